@@ -1,0 +1,406 @@
+Imports System.Reflection
+Imports System.CodeDom.Compiler
+Imports System.Runtime.InteropServices
+Imports word = Microsoft.Office.Interop.Word
+Imports microsoft.office.core
+Imports excel = Microsoft.Office.Interop.Excel
+Imports msword = Microsoft.Office.Tools.Word
+Imports office = Microsoft.Office.Core
+Imports System.Text.RegularExpressions
+
+Namespace WordAddIn1
+''' <summary>
+''' Form that reads the current Excel selection (Check) and then inserts or deletes rows, columns or
+''' ranges on that sheet and renames the matching Word bookmarks (Insert). The sheet, criterion and
+''' range found by Check are carried to Insert only through the text of SheetLabel, CriteriaLabel
+''' and RangeLabel.
+''' </summary>
+Public Class excelchange
+
+
+    ''' <summary>
+    ''' Fills the labels that ApplyButton_Click later reads back. It changes nothing in the workbook
+    ''' or the document.
+    ''' </summary>
+    Private Sub RunButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RunButton.Click
+        ' Developer builds skip the license check entirely.
+        If Not LicenseGuard.IsDeveloperBuild() AndAlso Not LicenseGuard.IsLicenseValid() Then
+            LicenseGuard.ShowLicenseMessage()
+            Return
+        End If
+        Dim wrd As word.Application = WordAppProvider.ThisAddIn.Application
+        ' GetObject with no path attaches to an Excel instance that is already running and raises
+        ' an error when none is.
+        Dim excelapp As excel.Application = CType(GetObject(, "Excel.Application"), excel.Application)
+        Dim Workbook As excel.Workbook = excelapp.ActiveWorkbook
+        If Workbook Is Nothing Then
+            MsgBox("There is no active Excel file ")
+            Return
+        End If
+        ' The run stops only when exactly one cell of FirstCacheObject is non-blank; zero or
+        ' several non-blank cells let it continue.
+        Dim xpoints As Double = Workbook.Application.WorksheetFunction.CountA(OfficeObjects.FirstCacheObject)
+        If xpoints = 1 Then
+            MsgBox("Point X is missing")
+            Return
+        End If
+        Dim c As excel.Range = CType(Workbook.Application.Selection, excel.Range)
+        Dim product As String = CStr(c.Parent.name)
+        Dim nowvalue As String
+        Dim nowrange As String
+        ' Row 2 of SecondCacheObject is used as a Like pattern for the sheet name, and row 1 holds
+        ' the value shown as the criterion. The loop is bounded by FirstCacheObject's column
+        ' count, so both caches must be at least that wide.
+        For lastrow As Object = 1 To OfficeObjects.FirstCacheObject.Columns.Count Step 1
+            If product Like OfficeObjects.SecondCacheObject(2, lastrow) Then
+                nowvalue = CStr(OfficeObjects.SecondCacheObject(1, lastrow))
+                CriteriaLabel.Text = nowvalue
+                Exit For
+            Else
+                ' A miss writes "Not found" on every pass, so the label ends as either the first
+                ' matching criterion or "Not found". In the second case no EXCEL bookmark can
+                ' match in ApplyButton_Click.
+                CriteriaLabel.Text = "Not found"
+            End If
+        Next
+
+        ' Stripping "$" turns "$C$1:$E$9" into "C1:E9". ApplyButton_Click splits this text on ":",
+        ' so it needs a two-part address; a single cell such as "A1" has no second part.
+        nowrange = Replace(c.Address(), "$", String.Empty)
+        SheetLabel.Text = c.Parent.name
+        RangeLabel.Text = nowrange
+        RowCountLabel.Text = Workbook.Application.Range(RangeLabel.Text).Rows.Count
+        ColumnCountLabel.Text = Workbook.Application.Range(RangeLabel.Text).Columns.Count
+    End Sub
+
+    ''' <summary>
+    ''' Mode "Before" inserts and "After" deletes in the sheet named by SheetLabel, then shifts the
+    ''' cell part of each bookmark whose criterion matches. The Excel change is made first, so a
+    ''' failure in the bookmark loop leaves the sheet changed and the bookmarks only partly renamed.
+    ''' </summary>
+    Private Sub ApplyButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
+        Dim wrd As word.Application = WordAppProvider.ThisAddIn.Application
+        Dim excelapp As excel.Application = CType(GetObject(, "Excel.Application"), excel.Application)
+        Dim Workbook As excel.Workbook = excelapp.ActiveWorkbook
+        Dim count As Integer = 0
+        Dim ffirst As String
+        Dim myval As String
+        Dim newname As String
+        Dim cleanname As String
+        Dim textrowcolumn As String
+        Dim myFirstChar As String
+        Dim mylastchar As String
+        Dim oBookmark As Object
+        ' "00" is the designer's initial label text, so this means Check has not run yet.
+        If RangeLabel.Text = "00" Then
+            MsgBox("Please check a selection in excel first.")
+            Return
+        End If
+        Dim rowsize As Int32 = Workbook.Application.Range(RangeLabel.Text).Rows.Count
+        Dim columnsize As Int32 = Workbook.Application.Range(RangeLabel.Text).Columns.Count
+        ffirst = Split(RangeLabel.Text, ":")(0)
+        myval = Split(RangeLabel.Text, ":")(1)
+        ' The range must start with exactly one uppercase letter, such as "C" in "C:E" from a
+        ' whole-column selection. "AA" or "C1" is rejected.
+        Dim regexItem As New Regex("^[A-Z]$")
+        If regexItem.IsMatch(ffirst) Then
+
+        Else
+            MsgBox("Please select column in excel.")
+            Return
+        End If
+
+        count = 0
+        ' The combo boxes are editable, so typed text that matches no option skips every branch,
+        ' but the final rename pass still runs.
+        If ModeComboBox.Text = "Before" Then
+            If ActionComboBox.Text = "Down" Then
+                Dim rngt As Object = Workbook.Sheets(SheetLabel.Text).Rows(Workbook.Application.Range(ffirst).Row)
+                rngt.Resize(rowsize).Insert()
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                    If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
+                        ' Names are read by position between uppercase "R" characters: segment 1
+                        ' is compared with the criterion and segment 2 is used as a cell address.
+                        ' An "R" inside either one shifts these positions.
+                        textrowcolumn = Split(oBookmark.Name, "R")(0)
+                        myFirstChar = Split(oBookmark.Name, "R")(1)
+                        mylastchar = Split(oBookmark.Name, "R")(2)
+                        ' Bookmarks on or below the first selected row move down by rowsize. With
+                        ' first row 5 and rowsize 3, B7 becomes B10 and B4 is left unchanged.
+                        If (myFirstChar = CriteriaLabel.Text And Workbook.Application.Range(mylastchar).Row() >= Workbook.Application.Range(ffirst).Row()) Then
+                            mylastchar = Replace(Workbook.Application.Range(mylastchar).Offset(rowsize, 0).Address(), "$", String.Empty)
+                            count = count + 1
+                            ' Select must come before Delete, because the re-added bookmark takes
+                            ' its span from wrd.Selection.Range and a deleted bookmark has no
+                            ' range to select.
+                            oBookmark.Select()
+                            oBookmark.Delete()
+                            newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                            ' Spaces are appended until the name is free, so a shifted name that
+                            ' collides with an existing bookmark does not reuse that name.
+                            While (wrd.ActiveDocument.Bookmarks.Exists(newname))
+                                newname = newname + " "
+                            End While
+                            With wrd.ActiveDocument.Bookmarks
+                                .Add(newname, wrd.Selection.Range)
+                                .DefaultSorting = word.WdBookmarkSortBy.wdSortByLocation
+                                .ShowHidden = False
+                            End With
+
+                        End If
+                    End If
+                Next
+                'end of row down
+            ElseIf ActionComboBox.Text = "Right" Then
+                ' The column number comes from ffirst; the column count comes from the whole label
+                ' range, so "C:E" inserts 3 columns before C.
+                Dim rngt As Object = Workbook.Sheets(SheetLabel.Text).Columns(Workbook.Application.Range(ffirst).Column)
+                rngt.Resize(, columnsize).Insert()
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                    If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
+                        textrowcolumn = Split(oBookmark.Name, "R")(0)
+                        myFirstChar = Split(oBookmark.Name, "R")(1)
+                        mylastchar = Split(oBookmark.Name, "R")(2)
+                        If (myFirstChar = CriteriaLabel.Text And Workbook.Application.Range(mylastchar).Column() >= Workbook.Application.Range(ffirst).Column()) Then
+                            mylastchar = Replace(Workbook.Application.Range(mylastchar).Offset(0, columnsize).Address(), "$", String.Empty)
+                            count = count + 1
+                            oBookmark.Select()
+                            oBookmark.Delete()
+                            newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                            While (wrd.ActiveDocument.Bookmarks.Exists(newname))
+                                newname = newname + " "
+                            End While
+                            With wrd.ActiveDocument.Bookmarks
+                                .Add(newname, wrd.Selection.Range)
+                                .DefaultSorting = word.WdBookmarkSortBy.wdSortByLocation
+                                .ShowHidden = False
+                            End With
+                        End If
+                    End If
+                Next
+            ElseIf ActionComboBox.Text = "Range Down" Then
+                Workbook.Sheets(SheetLabel.Text).Range(RangeLabel.Text).Insert(excel.XlInsertShiftDirection.xlShiftDown)
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                    If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
+                        textrowcolumn = Split(oBookmark.Name, "R")(0)
+                        myFirstChar = Split(oBookmark.Name, "R")(1)
+                        mylastchar = Split(oBookmark.Name, "R")(2)
+                        ' Only cells inside the selected columns, at or below the first selected
+                        ' row, move down, because xlShiftDown leaves other columns in place.
+                        If (myFirstChar = CriteriaLabel.Text And Workbook.Application.Range(mylastchar).Row() >= Workbook.Application.Range(ffirst).Row() And
+                            Workbook.Application.Range(mylastchar).Column() >= Workbook.Application.Range(ffirst).Column() And Workbook.Application.Range(mylastchar).Column() <= Workbook.Application.Range(myval).Column()) Then
+                            mylastchar = Replace(Workbook.Application.Range(mylastchar).Offset(rowsize, 0).Address(), "$", String.Empty)
+                            count = count + 1
+                            oBookmark.Select()
+                            oBookmark.Delete()
+                            newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                            While (wrd.ActiveDocument.Bookmarks.Exists(newname))
+                                newname = newname + " "
+                            End While
+                            With wrd.ActiveDocument.Bookmarks
+                                .Add(newname, wrd.Selection.Range)
+                                .DefaultSorting = word.WdBookmarkSortBy.wdSortByLocation
+                                .ShowHidden = False
+                            End With
+                        End If
+                    End If
+                Next
+            ElseIf ActionComboBox.Text = "Range Right" Then
+                Workbook.Sheets(SheetLabel.Text).Range(RangeLabel.Text).Insert(excel.XlInsertShiftDirection.xlShiftToRight)
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                    If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
+                        textrowcolumn = Split(oBookmark.Name, "R")(0)
+                        myFirstChar = Split(oBookmark.Name, "R")(1)
+                        mylastchar = Split(oBookmark.Name, "R")(2)
+                        ' Only cells inside the selected rows, at or right of the first selected
+                        ' column, move right.
+                        If (myFirstChar = CriteriaLabel.Text And Workbook.Application.Range(mylastchar).Column() >= Workbook.Application.Range(ffirst).Column() And
+                        Workbook.Application.Range(mylastchar).Row() >= Workbook.Application.Range(ffirst).Row() And Workbook.Application.Range(mylastchar).Row() <= Workbook.Application.Range(myval).Row()) Then
+                            mylastchar = Replace(Workbook.Application.Range(mylastchar).Offset(0, columnsize).Address(), "$", String.Empty)
+                            count = count + 1
+                            oBookmark.Select()
+                            oBookmark.Delete()
+                            newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                            While (wrd.ActiveDocument.Bookmarks.Exists(newname))
+                                newname = newname + " "
+                            End While
+                            With wrd.ActiveDocument.Bookmarks
+                                .Add(newname, wrd.Selection.Range)
+                                .DefaultSorting = word.WdBookmarkSortBy.wdSortByLocation
+                                .ShowHidden = False
+                            End With
+                        End If
+                    End If
+                Next
+            End If
+        ElseIf ModeComboBox.Text = "After" Then
+            If ActionComboBox.Text = "Down" Then
+                Dim rngt As Object = Workbook.Sheets(SheetLabel.Text).Rows(Workbook.Application.Range(ffirst).Row)
+                rngt.Resize(rowsize).Delete()
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                    If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
+                        textrowcolumn = Split(oBookmark.Name, "R")(0)
+                        myFirstChar = Split(oBookmark.Name, "R")(1)
+                        mylastchar = Split(oBookmark.Name, "R")(2)
+                        If (myFirstChar = CriteriaLabel.Text And Workbook.Application.Range(mylastchar).Row() >= Workbook.Application.Range(ffirst).Row()) Then
+                            ' Rows below the first selected row move up by rowsize. A bookmark on
+                            ' the first row itself loses its bookmark, while its document text
+                            ' stays. With first row 5 and rowsize 2, B9 becomes B7 and B5 is
+                            ' removed.
+                            If (Workbook.Application.Range(mylastchar).Row() > Workbook.Application.Range(ffirst).Row()) Then
+                                mylastchar = Replace(Workbook.Application.Range(mylastchar).Offset(-rowsize, 0).Address(), "$", String.Empty)
+                                count = count + 1
+                                oBookmark.Select()
+                                oBookmark.Delete()
+                                newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                                While (wrd.ActiveDocument.Bookmarks.Exists(newname))
+                                    newname = newname + " "
+                                End While
+                                With wrd.ActiveDocument.Bookmarks
+                                    .Add(newname, wrd.Selection.Range)
+                                    .DefaultSorting = word.WdBookmarkSortBy.wdSortByLocation
+                                    .ShowHidden = False
+                                End With
+                            Else
+                                oBookmark.Delete()
+                                count = count + 1
+                            End If
+                        End If
+                    End If
+                Next
+                'end of row down
+            ElseIf ActionComboBox.Text = "Right" Then
+                Dim rngt As Object = Workbook.Sheets(SheetLabel.Text).Columns(Workbook.Application.Range(ffirst).Column)
+                rngt.Resize(, columnsize).Delete()
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                    If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
+                        textrowcolumn = Split(oBookmark.Name, "R")(0)
+                        myFirstChar = Split(oBookmark.Name, "R")(1)
+                        mylastchar = Split(oBookmark.Name, "R")(2)
+                        If (myFirstChar = CriteriaLabel.Text And Workbook.Application.Range(mylastchar).Column() >= Workbook.Application.Range(ffirst).Column()) Then
+                            ' Columns after the last selected column (myval) move left by
+                            ' columnsize; columns from the first to the last selected column are
+                            ' removed. With "C:E", G becomes D and D is removed.
+                            If (Workbook.Application.Range(mylastchar).Column() > Workbook.Application.Range(myval).Column()) Then
+                                mylastchar = Replace(Workbook.Application.Range(mylastchar).Offset(0, -columnsize).Address(), "$", String.Empty)
+                                count = count + 1
+                                oBookmark.Select()
+                                oBookmark.Delete()
+                                newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                                While (wrd.ActiveDocument.Bookmarks.Exists(newname))
+                                    newname = newname + " "
+                                End While
+                                With wrd.ActiveDocument.Bookmarks
+                                    .Add(newname, wrd.Selection.Range)
+                                    .DefaultSorting = word.WdBookmarkSortBy.wdSortByLocation
+                                    .ShowHidden = False
+                                End With
+                            Else
+                                oBookmark.Delete()
+                                count = count + 1
+                            End If
+                        End If
+                    End If
+                Next
+            ElseIf ActionComboBox.Text = "Range Down" Then
+                Workbook.Sheets(SheetLabel.Text).Range(RangeLabel.Text).Delete(excel.XlDeleteShiftDirection.xlShiftUp)
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                    If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
+                        textrowcolumn = Split(oBookmark.Name, "R")(0)
+                        myFirstChar = Split(oBookmark.Name, "R")(1)
+                        mylastchar = Split(oBookmark.Name, "R")(2)
+                        If (myFirstChar = CriteriaLabel.Text And Workbook.Application.Range(mylastchar).Row() >= Workbook.Application.Range(ffirst).Row() And
+                            Workbook.Application.Range(mylastchar).Column() >= Workbook.Application.Range(ffirst).Column() And Workbook.Application.Range(mylastchar).Column() <= Workbook.Application.Range(myval).Column()) Then
+                            ' Within the selected columns, rows at or below the last selected row
+                            ' move up by rowsize; rows from the first up to the last are removed.
+                            ' With A3:B5, B8 becomes B5 and B4 is removed.
+                            If (Workbook.Application.Range(mylastchar).Row() >= Workbook.Application.Range(myval).Row()) Then
+                                mylastchar = Replace(Workbook.Application.Range(mylastchar).Offset(-rowsize, 0).Address(), "$", String.Empty)
+                                count = count + 1
+                                oBookmark.Select()
+                                oBookmark.Delete()
+                                newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                                While (wrd.ActiveDocument.Bookmarks.Exists(newname))
+                                    newname = newname + " "
+                                End While
+                                With wrd.ActiveDocument.Bookmarks
+                                    .Add(newname, wrd.Selection.Range)
+                                    .DefaultSorting = word.WdBookmarkSortBy.wdSortByLocation
+                                    .ShowHidden = False
+                                End With
+                            Else
+                                oBookmark.Delete()
+                                count = count + 1
+                            End If
+                        End If
+                    End If
+                Next
+            ElseIf ActionComboBox.Text = "Range Right" Then
+                Workbook.Sheets(SheetLabel.Text).Range(RangeLabel.Text).Delete(excel.XlDeleteShiftDirection.xlShiftToLeft)
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                    If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
+                        textrowcolumn = Split(oBookmark.Name, "R")(0)
+                        myFirstChar = Split(oBookmark.Name, "R")(1)
+                        mylastchar = Split(oBookmark.Name, "R")(2)
+                        If (myFirstChar = CriteriaLabel.Text And Workbook.Application.Range(mylastchar).Column() >= Workbook.Application.Range(ffirst).Column() And
+                        Workbook.Application.Range(mylastchar).Row() >= Workbook.Application.Range(ffirst).Row() And Workbook.Application.Range(mylastchar).Row() <= Workbook.Application.Range(myval).Row()) Then
+                            ' Within the selected rows, columns at or right of the last selected
+                            ' column move left by columnsize; earlier columns from the first one
+                            ' on are removed.
+                            If (Workbook.Application.Range(mylastchar).Column() >= Workbook.Application.Range(myval).Column()) Then
+                                mylastchar = Replace(Workbook.Application.Range(mylastchar).Offset(0, -columnsize).Address(), "$", String.Empty)
+                                count = count + 1
+                                oBookmark.Select()
+                                oBookmark.Delete()
+                                newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                                While (wrd.ActiveDocument.Bookmarks.Exists(newname))
+                                    newname = newname + " "
+                                End While
+                                With wrd.ActiveDocument.Bookmarks
+                                    .Add(newname, wrd.Selection.Range)
+                                    .DefaultSorting = word.WdBookmarkSortBy.wdSortByLocation
+                                    .ShowHidden = False
+                                End With
+                            Else
+                                oBookmark.Delete()
+                                count = count + 1
+
+                            End If
+
+                        End If
+                    End If
+                Next
+            End If
+        End If
+        ' Every EXCEL bookmark is re-added under the name rebuilt from its segments, whether or
+        ' not it moved. This pass does not add to count.
+        For Each oBookmark In wrd.ActiveDocument.Bookmarks
+            If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
+                textrowcolumn = Split(oBookmark.Name, "R")(0)
+                myFirstChar = Split(oBookmark.Name, "R")(1)
+                mylastchar = Split(oBookmark.Name, "R")(2)
+                oBookmark.Select()
+                oBookmark.Delete()
+                cleanname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                While (wrd.ActiveDocument.Bookmarks.Exists(cleanname))
+                    cleanname = cleanname + " "
+                End While
+                With wrd.ActiveDocument.Bookmarks
+                    .Add(cleanname, wrd.Selection.Range)
+                    .DefaultSorting = word.WdBookmarkSortBy.wdSortByLocation
+                    .ShowHidden = False
+                End With
+            End If
+        Next
+        ' count is the number of bookmarks shifted plus those removed in the chosen branch.
+        MsgBox("Done, " & count & " Excel references ")
+
+    End Sub
+
+    Private Sub excelchange_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+    End Sub
+
+
+End Class
+End Namespace
