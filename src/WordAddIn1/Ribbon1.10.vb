@@ -9,12 +9,12 @@ Namespace WordAddIn1
 Partial Public Class Ribbon1
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
-    Private Sub InsertBookmarkFromSheet(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+    Private Sub InsertBookmarkFromSheet(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonEleven.Click
         ' An authorised licence falls through to the work. Otherwise a passing time check is
         ' required, or the free-use info is shown.
-        If LicenseGuard.GetAuthType() Then
-        ElseIf Not LicenseGuard.GetEexcuteTime() Then
-            LicenseGuard.ShowFreeInfo()
+        If LicenseGuard.IsRegistered() Then
+        ElseIf Not LicenseGuard.IsTrialActive() Then
+            LicenseGuard.ShowRegistration()
             Exit Sub
         End If
         ' From here any failing late-bound call is skipped and the next statement runs. If Excel
@@ -131,10 +131,10 @@ Partial Public Class Ribbon1
         MsgBox(ResourceStrings.GetResourceString(-1402914324))
     End Sub
 
-    Private Sub ProcessSelectedBookmarks(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-        If LicenseGuard.GetAuthType() Then
-        ElseIf Not LicenseGuard.GetEexcuteTime() Then
-            LicenseGuard.ShowFreeInfo()
+    Private Sub ProcessSelectedBookmarks(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonSix.Click
+        If LicenseGuard.IsRegistered() Then
+        ElseIf Not LicenseGuard.IsTrialActive() Then
+            LicenseGuard.ShowRegistration()
             Exit Sub
         End If
         ' A failure on one bookmark does not stop the rest from being processed.
@@ -147,21 +147,21 @@ Partial Public Class Ribbon1
         MsgBox(ResourceStrings.GetResourceString(-1402914324))
     End Sub
 
-    Private Sub OpenYanseForm(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+    Private Sub OpenYanseForm(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonFifteen.Click
         ' Each click opens a new window. Earlier ones are not reused or closed.
         Dim yansefrome As New yanse
         yansefrome.Show()
         yansefrome.TopMost = True
     End Sub
 
-    Private Sub OpenYanseWindow(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+    Private Sub OpenYanseWindow(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonTwentyOne.Click
 
         Dim yansefrome As New yanse
         yansefrome.Show()
         yansefrome.TopMost = True
     End Sub
 
-    Private Sub ToggleRegistrationState(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+    Private Sub ToggleRegistrationState(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles CheckBox1.Click
         ' And evaluates both operands. A filled d1 is only reported. An empty d1 is seeded
         ' together with d2 first.
         If CheckBox1.Checked = True And SettingsAccess.Settings.d1 <> String.Empty Then
@@ -176,7 +176,7 @@ Partial Public Class Ribbon1
 
     End Sub
 
-    Private Sub OpenSecondaryForm(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+    Private Sub OpenSecondaryForm(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonSixteen.Click
         Dim baol As New ColorSettingsForm
         baol.Show()
         baol.TopMost = True
@@ -184,7 +184,7 @@ Partial Public Class Ribbon1
 
 
 
-    Private Sub OpenMessagingForm(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+    Private Sub OpenMessagingForm(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonNineteen.Click
         ' Each click opens another window, which is set topmost after it is shown.
         Dim wx As New 微信
         wx.Show()

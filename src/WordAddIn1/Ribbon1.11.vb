@@ -8,7 +8,7 @@ Partial Public Class Ribbon1
     ''' <summary>
     ''' Shows one message box per selected paragraph, so a large selection means many clicks.
     ''' </summary>
-    Private Sub ReportParagraphType(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs)
+    Private Sub ReportParagraphType(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles ButtonFourteen.Click
         Dim titleBar As Microsoft.Office.Interop.Word.Application = WordAppProvider.ThisAddIn.Application
         Dim para As Object
         Dim myvar As Boolean
@@ -74,12 +74,12 @@ Partial Public Class Ribbon1
     End Sub
 
 
-    Private Sub OnSecondButtonClick(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs)
+    Private Sub OnSecondButtonClick(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles SecondButton.Click
 
 
     End Sub
 
-    Private Sub OnCheckStatusClick(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs)
+    Private Sub OnCheckStatusClick(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles FourthButton.Click
 
         ' Disconnect runs only when Connect returns False.
         If LicenseGuard.Connect Then
@@ -90,11 +90,11 @@ Partial Public Class Ribbon1
 
     End Sub
 
-    Private Sub OnThirdButtonClick(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs)
+    Private Sub OnThirdButtonClick(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles ThirdButton.Click
 
     End Sub
 
-    Private Sub OnShowChangeFormClick(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs)
+    Private Sub OnShowChangeFormClick(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles ButtonSeven.Click
 
 
         ' A new form is created on every click, and Show is non-modal, so Word stays usable.

@@ -26,7 +26,7 @@ Partial Public Class Ribbon1
     End Sub
 
     ''选中表格后，快捷按钮显示表格数量
-    Private Sub CountTablesInSelection(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+    Private Sub CountTablesInSelection(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonNine.Click
         ' Every failing interop call below is skipped silently, so without an active document or a
         ' table at the cursor nothing is shown.
         On Error Resume Next
@@ -56,14 +56,14 @@ Partial Public Class Ribbon1
 
 
 
-    Private Sub WriteFirstCellFromSheet(ByVal sender As Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+    Private Sub WriteFirstCellFromSheet(ByVal sender As Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonTen.Click
         ' Needs an open workbook and at least one table in the active document; this handler has
         ' no error trap.
         WordAppProvider.ThisAddIn.Application.ActiveDocument.Tables(1).Cell(1, 1).Range.Text = CStr(CallByName(CallByName(CallByName(OfficeObjects.ActiveWorkbook.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(1, 1), ResourceStrings.GetResourceString(-1402914295), CallType.Get))
     End Sub
 
     ''复制数据到目标文件的坐标表中，GetObject是用来打开已经打开的excel文件，可以直接定位到它下面
-    Private Sub CreateIndexSheet(ByVal sender As Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+    Private Sub CreateIndexSheet(ByVal sender As Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonFour.Click
         On Error Resume Next
         Dim application As Microsoft.Office.Interop.Word.Application
         Dim xlsApp As Excel.Application

@@ -6,13 +6,13 @@ Namespace WordAddIn1
 Partial Public Class Ribbon1
     Inherits RibbonBase
 
-    Private Sub FillTableFromExcel(ByVal sender As Object, ByVal e As RibbonControlEventArgs)
+    Private Sub FillTableFromExcel(ByVal sender As Object, ByVal e As RibbonControlEventArgs) Handles ButtonThree.Click
         ' Any failing call is skipped and execution goes on with the next statement, so later
         ' steps see whatever values earlier steps left, and the screen updating at 189 is still
         ' restored.
         On Error Resume Next
 
-        Dim WdApp As Word.Application = WordAppProvider.GetInstance().GetWordApplication()
+        Dim WdApp As Word.Application = WordAppProvider.ThisAddIn.Application
         Dim Selection As Word.Selection
         Dim ExcelApp As Excel.Application
         Dim ExcelWkBk As Excel.Workbook

@@ -6,7 +6,7 @@ Namespace WordAddIn1
     Partial Public Class Ribbon1
         Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
-        Private Sub DeleteBookmarks(sender As Object, e As RibbonControlEventArgs)
+        Private Sub DeleteBookmarks(sender As Object, e As RibbonControlEventArgs) Handles ButtonSeventeen.Click
             ' Errors never stop this handler; each failing statement is skipped and the next one
             ' runs.
             On Error Resume Next
@@ -27,7 +27,7 @@ Namespace WordAddIn1
             MsgBox("书签已清除。", vbOKOnly)
         End Sub
 
-        Private Sub SyncBookmarksFromWorkbook(sender As Object, e As RibbonControlEventArgs)
+        Private Sub SyncBookmarksFromWorkbook(sender As Object, e As RibbonControlEventArgs) Handles ButtonTwentyTwo.Click
             On Error Resume Next
 
             Dim sTime As Object
@@ -107,7 +107,7 @@ Namespace WordAddIn1
             End If
         End Sub
 
-        Private Sub CycleHighlightColor(sender As Object, e As RibbonControlEventArgs)
+        Private Sub CycleHighlightColor(sender As Object, e As RibbonControlEventArgs) Handles ButtonTwenty.Click
             On Error Resume Next
             Dim myWord As Word.Application
             myWord = WordAppProvider.ThisAddIn.Application
@@ -170,11 +170,11 @@ Namespace WordAddIn1
 
         End Sub
 
-        Private Sub OnPlaceholderClick(sender As Object, e As RibbonControlEventArgs)
+        Private Sub OnPlaceholderClick(sender As Object, e As RibbonControlEventArgs) Handles FirstButton.Click
 
         End Sub
 
-        Private Sub OpenWeChatForm(sender As Object, e As RibbonControlEventArgs)
+        Private Sub OpenWeChatForm(sender As Object, e As RibbonControlEventArgs) Handles ButtonEighteen.Click
             Dim new_wchat As New 微信()
             new_wchat.Show()
             ' Shown without blocking, and kept above other windows.

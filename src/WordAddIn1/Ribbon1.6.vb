@@ -5,13 +5,13 @@ Namespace WordAddIn1
 Partial Public Class Ribbon1
     Inherits RibbonBase
 
-    Private Sub FillTableFromSheet(ByVal sender As Object, ByVal e As RibbonControlEventArgs)
+    Private Sub FillTableFromSheet(ByVal sender As Object, ByVal e As RibbonControlEventArgs) Handles ButtonEight.Click
 
         ' Any failing call is skipped and execution carries on, so screen updating is still
         ' switched back on at the end.
         On Error Resume Next
 
-        Dim appWord As Word.Application = VSTO880.WordAppProvider.ThisAddIn.Application
+        Dim appWord As Word.Application = WordAppProvider.ThisAddIn.Application
 
         Dim Excel As Excel.Application
         ' Attaches to an Excel instance that is already running; no new one is started.
@@ -147,12 +147,12 @@ Partial Public Class Ribbon1
     End Sub
 
 
-    Private Sub OnRibbonActionOne(ByVal sender As Object, ByVal e As RibbonControlEventArgs)
+    Private Sub OnRibbonActionOne(ByVal sender As Object, ByVal e As RibbonControlEventArgs) Handles FifthButton.Click
 
     End Sub
 
 
-    Private Sub OnRibbonActionTwo(ByVal sender As Object, ByVal e As RibbonControlEventArgs)
+    Private Sub OnRibbonActionTwo(ByVal sender As Object, ByVal e As RibbonControlEventArgs) Handles SixthButton.Click
 
 
     End Sub

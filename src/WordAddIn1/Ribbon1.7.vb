@@ -13,19 +13,19 @@ Partial Public Class Ribbon1
     ''' Ribbon handler that copies the Excel selection cell by cell into the Word table at the
     ''' cursor.
     ''' </summary>
-    Private Sub SyncExcelDataToWordTable(sender As Object, e As RibbonControlEventArgs)
+    Private Sub SyncExcelDataToWordTable(sender As Object, e As RibbonControlEventArgs) Handles ButtonOne.Click
         ' An activated licence goes straight through; otherwise CheckLicense must succeed or the
         ' command stops with an error.
-        If LicenseGuard.IsActivated() Then
-        ElseIf Not LicenseGuard.CheckLicense() Then
-            LicenseGuard.ShowLicenseError()
+        If LicenseGuard.IsRegistered() Then
+        ElseIf Not LicenseGuard.IsTrialActive() Then
+            LicenseGuard.ShowRegistration()
             Exit Sub
         End If
         ' From here on a failing statement is skipped and the next one runs. If no Excel instance
         ' is running, GetObject fails, cl_rg stays Nothing and the check below ends the command.
         On Error Resume Next
 
-        Dim get_rg As WordApp = WordAppProvider.Instance.Application
+        Dim get_rg As WordApp = WordAppProvider.ThisAddIn.Application
         Dim cl_rg As Excel.Workbook
         ' GetObject with no path attaches to an Excel instance that is already running.
         Dim cl_WordX As Excel.Application = GetObject(, "Excel.Application")
@@ -100,7 +100,7 @@ Partial Public Class Ribbon1
                                     ' configured d2 value, the cell is emptied and retyped instead
                                     ' of having Range.Text replaced. An empty d2 never takes this
                                     ' path.
-                                    If get_rg.ActiveDocument.Tables(nb_tb).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.HighlightColorIndex = SettingsAccess.Current.d2 And CheckBox1.Checked = True And SettingsAccess.Current.d2 <> String.Empty Then
+                                    If get_rg.ActiveDocument.Tables(nb_tb).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 And CheckBox1.Checked = True And SettingsAccess.Settings.d2 <> String.Empty Then
                                         Dim llt As Integer
                                         llt = Len(get_rg.ActiveDocument.Tables(nb_tb).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Text)
                                         get_rg.ActiveDocument.Tables(nb_tb).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Select()
@@ -166,7 +166,7 @@ lbl:
                                 If Trim(Replace(Replace(get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Text, Chr(13), String.Empty), Chr(7), String.Empty)) = Trim(CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt, var_addlg + decal), ResourceStrings.GetResourceString(-1402914627), CallType.Get)) And CheckBox2.Checked = True Then GoTo lbl2
                                 If CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt, var_addlg + decal), ResourceStrings.GetResourceString(-1402914372), CallType.Get) IsNot Nothing Or CheckBox3.Checked = False Then
 
-                                    If get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.HighlightColorIndex = SettingsAccess.Current.d2 And CheckBox1.Checked = True And SettingsAccess.Current.d2 <> String.Empty Then
+                                    If get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 And CheckBox1.Checked = True And SettingsAccess.Settings.d2 <> String.Empty Then
                                         Dim llt As Integer
                                         llt = Len(get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Text)
                                         get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Select()

@@ -8,7 +8,7 @@ Partial Public Class Ribbon1
     Inherits RibbonBase
 
 #Region "Check Code"
-    Private Sub NumberTableCells(sender As Object, e As RibbonControlEventArgs)
+    Private Sub NumberTableCells(sender As Object, e As RibbonControlEventArgs) Handles ButtonTwo.Click
 
         Dim app As word.Application
         Dim wdk As excel.Workbook
@@ -27,9 +27,9 @@ Partial Public Class Ribbon1
         Dim m As Object
         Dim k As Object
 
-        If LicenseGuard.IsActivated() Then
+        If LicenseGuard.IsRegistered() Then
         ElseIf Not LicenseGuard.IsTrialActive() Then
-            LicenseGuard.ShowActivationPrompt()
+            LicenseGuard.ShowRegistration()
             Exit Sub
         End If
 
@@ -93,7 +93,7 @@ Partial Public Class Ribbon1
                                         ' When CheckBox3 is checked, a cell without this property
                                         ' ends the lookup without writing anything.
                                         If Not CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914372), CallType.Get) Is Nothing Or CheckBox3.Checked = False Then
-                                            If app.ActiveDocument.Tables(odst).Cell(RowM + i - 1, Col + j - 1).Range.HighlightColorIndex = SettingsAccess.value.ordata2 And CheckBox1.Checked = True And SettingsAccess.value.ordata2 <> "" Then
+                                            If app.ActiveDocument.Tables(odst).Cell(RowM + i - 1, Col + j - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 And CheckBox1.Checked = True And SettingsAccess.Settings.d2 <> "" Then
 
 
                                                 ' Range.Text of a cell ends with the two-character
@@ -163,7 +163,7 @@ Partial Public Class Ribbon1
 
                                         If Not CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914372), CallType.Get) Is Nothing Or CheckBox3.Checked = False Then
 
-                                            If app.ActiveDocument.Tables(odst).Tables((app.Selection.Tables.Item(1).ID)).Cell(RowM + i - 1, Col + j - 1).Range.HighlightColorIndex = SettingsAccess.value.ordata2 And CheckBox1.Checked = True And SettingsAccess.value.ordata2 <> "" Then
+                                            If app.ActiveDocument.Tables(odst).Tables((app.Selection.Tables.Item(1).ID)).Cell(RowM + i - 1, Col + j - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 And CheckBox1.Checked = True And SettingsAccess.Settings.d2 <> "" Then
                                                 CellInt = Len(app.ActiveDocument.Tables(odst).Tables(app.Selection.Tables(1).ID).Cell(RowM + i - 1, Col + j - 1).Range.Text)
                                                 app.ActiveDocument.Tables(odst).Tables(app.Selection.Tables(1).ID).Cell(RowM + i - 1, Col + j - 1).Range.Select()
                                                 app.Selection.Collapse(1)

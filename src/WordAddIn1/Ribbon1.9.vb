@@ -8,7 +8,7 @@ Namespace WordAddIn1
 Partial Public Class Ribbon1
     Inherits RibbonBase
 
-    Private Sub CreateSheetIndex(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs)
+    Private Sub CreateSheetIndex(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles ButtonTwelve.Click
         ' Either a registration or an active trial lets the command run.
         If Not LicenseGuard.IsRegistered() AndAlso Not LicenseGuard.IsTrialActive() Then
             LicenseGuard.ShowRegistration()
@@ -28,9 +28,8 @@ Partial Public Class Ribbon1
             Exit Sub
         End Try
 
-        Call WordAppProvider.GetAddIn().GetApplication()
         Dim wbb As Excel.Workbook
-        wbb = OfficeObjects.ExcelApp.ActiveWorkbook
+        wbb = ExcelApp.ActiveWorkbook
 
         If wbb Is Nothing Then
             MsgBox(ResourceStrings.GetResourceString(-1402914243))
@@ -79,13 +78,13 @@ Partial Public Class Ribbon1
 
     End Sub
 
-    Private Sub RemoveBookmarks(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs)
+    Private Sub RemoveBookmarks(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles ButtonThirteen.Click
         ' Errors are skipped, so a bookmark that fails the call below does not stop the loop, and
         ' the closing message always shows.
         On Error Resume Next
         Dim doc As Word.Application '宏所在的Application
         Dim bm As Object
-        doc = WordAppProvider.GetAddIn().GetApplication()
+        doc = WordAppProvider.ThisAddIn.Application
         ' Hidden bookmarks are left out of the collection unless ShowHidden is True. It is set
         ' before the prompt, so it stays set even when the user cancels.
         doc.ActiveDocument.Bookmarks.ShowHidden = True
@@ -98,7 +97,7 @@ Partial Public Class Ribbon1
         MsgBox(ResourceStrings.GetResourceString(-1402914324))
 
     End Sub
-    Private Sub ShowBookmarkMatches(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs)
+    Private Sub ShowBookmarkMatches(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles ButtonFive.Click
         If Not LicenseGuard.IsRegistered() AndAlso Not LicenseGuard.IsTrialActive() Then
             LicenseGuard.ShowRegistration()
             Exit Sub
@@ -109,7 +108,7 @@ Partial Public Class Ribbon1
         Dim doc As Word.Application '宏所在的Application
         Dim bm As Object
         Dim i As Integer, findnumber As Integer
-        doc = WordAppProvider.GetAddIn().GetApplication()
+        doc = WordAppProvider.ThisAddIn.Application
         Dim ExcelApp As Excel.Application
         ExcelApp = GetObject(, ResourceStrings.GetResourceString(-1402915953))
 
@@ -145,7 +144,7 @@ Partial Public Class Ribbon1
         For Each bm In doc.ActiveDocument.Bookmarks
             If InStr(1, CallByName(bm, ResourceStrings.GetResourceString(-1402913516), CallType.Get), ResourceStrings.GetResourceString(-1402913525)) > 0 Then
                 findnumber = 0
-                kk = fpan.GetResultsView().Items.Add(i)
+                kk = fpan.ResultsView.Items.Add(i)
                 i = i + 1
                 CallByName(kk.SubItems, ResourceStrings.GetResourceString(-1402920699), CallType.Method, CallByName(bm, ResourceStrings.GetResourceString(-1402913516), CallType.Get))
                 CallByName(kk.SubItems, ResourceStrings.GetResourceString(-1402920699), CallType.Method, CallByName(CallByName(bm, ResourceStrings.GetResourceString(-1402914788), CallType.Get), ResourceStrings.GetResourceString(-1402913230), CallType.Get))

@@ -23,9 +23,9 @@ Public Class excelchange
     ''' or the document.
     ''' </summary>
     Private Sub RunButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RunButton.Click
-        ' Developer builds skip the license check entirely.
-        If Not LicenseGuard.IsDeveloperBuild() AndAlso Not LicenseGuard.IsLicenseValid() Then
-            LicenseGuard.ShowLicenseMessage()
+        ' A registered copy skips the trial check.
+        If Not LicenseGuard.IsRegistered() AndAlso Not LicenseGuard.IsTrialActive() Then
+            LicenseGuard.ShowRegistration()
             Return
         End If
         Dim wrd As word.Application = WordAppProvider.ThisAddIn.Application
@@ -100,9 +100,9 @@ Public Class excelchange
         Dim columnsize As Int32 = Workbook.Application.Range(RangeLabel.Text).Columns.Count
         ffirst = Split(RangeLabel.Text, ":")(0)
         myval = Split(RangeLabel.Text, ":")(1)
-        ' The range must start with exactly one uppercase letter, such as "C" in "C:E" from a
-        ' whole-column selection. "AA" or "C1" is rejected.
-        Dim regexItem As New Regex("^[A-Z]$")
+        ' The range must start with a cell of a one-letter column, such as "C3" in "C3:E9";
+        ' "AA3" or a bare "C" is rejected.
+        Dim regexItem As New Regex("^[A-Z][0-9]+$")
         If regexItem.IsMatch(ffirst) Then
 
         Else
