@@ -30,9 +30,10 @@ Friend NotInheritable Class AddInHost
         Dim timer As New Timer With {.Interval = 30}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                       If Not f.Visible OrElse Not f.Modal OrElse seen.Contains(f) Then Continue For
-                                       seen.Add(f)
                                        Dim field = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                       Dim isDialog = f.GetType().Name.EndsWith("DialogForm")
+                                       If Not f.Visible OrElse seen.Contains(f) OrElse (field Is Nothing AndAlso Not isDialog) Then Continue For
+                                       seen.Add(f)
                                        If field Is Nothing Then
                                            f.DialogResult = DialogResult.OK
                                        Else
