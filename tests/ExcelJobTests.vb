@@ -96,12 +96,20 @@ Public Class ExcelJobTests
         Dim outer = doc.Tables(1).Cell(1, 1)
         outer.AddTable(1, 1)
         Dim nested = outer.AddTable(2, 2)
+        nested.Cell(1, 2).Text = "keep"
+        ' Row 1 now holds two neighbours in the default colour: b belongs to a's run and is skipped.
+        _book.Sheets("Main").Range("B1").Font.Color = 0
         Dim host As New AddInHost(doc)
         nested.Cell(1, 1).Range.Select()
         host.Word.Selection.Collapse(1)
-        host.Ribbon.ButtonEight.PerformClick()
-        Assert.Equal({"a", "b", "", "d"}, {nested.Cell(1, 1).Text, nested.Cell(1, 2).Text, nested.Cell(2, 1).Text, nested.Cell(2, 2).Text})
+        ' A skip that runs past the selection never returns, so the click gets a time limit.
+        Dim click As New Threading.Thread(Sub() host.Ribbon.ButtonEight.PerformClick()) With {.IsBackground = True}
+        click.Start()
+        Assert.True(click.Join(10000), "FillTableFromSheet did not return")
+        Assert.Equal({"a", "keep", "", "d"}, {nested.Cell(1, 1).Text, nested.Cell(1, 2).Text, nested.Cell(2, 1).Text, nested.Cell(2, 2).Text})
         Assert.Equal("2", nested.ID)
+        Assert.True(host.Word.ScreenUpdating)
+        Assert.True(_excel.ScreenUpdating)
     End Sub
 
     <Fact>
@@ -123,8 +131,13 @@ Public Class ExcelJobTests
         form.ActionComboBox.Text = "Down"
         Assert.Equal({"Done, 1 Excel references "}, AddInHost.Answer(Sub() form.ApplyButton.PerformClick()))
         Assert.Equal("moved", main.Range("C7").Value)
-        Assert.True(doc.Bookmarks.Exists("REXCELEXCELEXCELMainRC7"))
-        Assert.True(doc.Bookmarks.Exists("REXCELEXCELMainRC2"))
+        Assert.True(doc.Bookmarks.Exists("REXCELMainRC7"))
+        Assert.True(doc.Bookmarks.Exists("REXCELMainRC2"))
+        ' The renamed bookmark still matches the criterion, so a second Insert moves it again.
+        Assert.Equal({"Done, 1 Excel references "}, AddInHost.Answer(Sub() form.ApplyButton.PerformClick()))
+        Assert.Equal("moved", main.Range("C9").Value)
+        Assert.True(doc.Bookmarks.Exists("REXCELMainRC9"))
+        Assert.True(doc.Bookmarks.Exists("REXCELMainRC2"))
     End Sub
 
     <Fact>

@@ -129,7 +129,7 @@ Partial Public Class Ribbon1
                         End If
                         ' Skips a run of same-coloured cells. If columns 2 to 4 match, a becomes 2
                         ' after i = 2, and i = 3 reads column 5.
-                        Do While wbExcel.ActiveSheet.Cells(index, i + a).Font.Color = wbExcel.ActiveSheet.Cells(index, i + 1 + a).Font.Color
+                        Do While i + a < col AndAlso wbExcel.ActiveSheet.Cells(index, i + a).Font.Color = wbExcel.ActiveSheet.Cells(index, i + 1 + a).Font.Color
                             a = a + 1
                         Loop
                     Next i

@@ -135,7 +135,7 @@ Public Class excelchange
                             ' range to select.
                             oBookmark.Select()
                             oBookmark.Delete()
-                            newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                            newname = "R" + myFirstChar + "R" + mylastchar
                             ' Spaces are appended until the name is free, so a shifted name that
                             ' collides with an existing bookmark does not reuse that name.
                             While (wrd.ActiveDocument.Bookmarks.Exists(newname))
@@ -166,7 +166,7 @@ Public Class excelchange
                             count = count + 1
                             oBookmark.Select()
                             oBookmark.Delete()
-                            newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                            newname = "R" + myFirstChar + "R" + mylastchar
                             While (wrd.ActiveDocument.Bookmarks.Exists(newname))
                                 newname = newname + " "
                             End While
@@ -193,7 +193,7 @@ Public Class excelchange
                             count = count + 1
                             oBookmark.Select()
                             oBookmark.Delete()
-                            newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                            newname = "R" + myFirstChar + "R" + mylastchar
                             While (wrd.ActiveDocument.Bookmarks.Exists(newname))
                                 newname = newname + " "
                             End While
@@ -220,7 +220,7 @@ Public Class excelchange
                             count = count + 1
                             oBookmark.Select()
                             oBookmark.Delete()
-                            newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                            newname = "R" + myFirstChar + "R" + mylastchar
                             While (wrd.ActiveDocument.Bookmarks.Exists(newname))
                                 newname = newname + " "
                             End While
@@ -252,7 +252,7 @@ Public Class excelchange
                                 count = count + 1
                                 oBookmark.Select()
                                 oBookmark.Delete()
-                                newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                                newname = "R" + myFirstChar + "R" + mylastchar
                                 While (wrd.ActiveDocument.Bookmarks.Exists(newname))
                                     newname = newname + " "
                                 End While
@@ -286,7 +286,7 @@ Public Class excelchange
                                 count = count + 1
                                 oBookmark.Select()
                                 oBookmark.Delete()
-                                newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                                newname = "R" + myFirstChar + "R" + mylastchar
                                 While (wrd.ActiveDocument.Bookmarks.Exists(newname))
                                     newname = newname + " "
                                 End While
@@ -319,7 +319,7 @@ Public Class excelchange
                                 count = count + 1
                                 oBookmark.Select()
                                 oBookmark.Delete()
-                                newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                                newname = "R" + myFirstChar + "R" + mylastchar
                                 While (wrd.ActiveDocument.Bookmarks.Exists(newname))
                                     newname = newname + " "
                                 End While
@@ -352,7 +352,7 @@ Public Class excelchange
                                 count = count + 1
                                 oBookmark.Select()
                                 oBookmark.Delete()
-                                newname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                                newname = "R" + myFirstChar + "R" + mylastchar
                                 While (wrd.ActiveDocument.Bookmarks.Exists(newname))
                                     newname = newname + " "
                                 End While
@@ -381,7 +381,7 @@ Public Class excelchange
                 mylastchar = Split(oBookmark.Name, "R")(2)
                 oBookmark.Select()
                 oBookmark.Delete()
-                cleanname = "R" + "EXCEL" + myFirstChar + "R" + mylastchar
+                cleanname = "R" + myFirstChar + "R" + mylastchar
                 While (wrd.ActiveDocument.Bookmarks.Exists(cleanname))
                     cleanname = cleanname + " "
                 End While
