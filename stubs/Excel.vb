@@ -478,9 +478,7 @@ Namespace Microsoft.Office.Interop.Excel
             Set(v As Object)
                 Dim s = If(v Is Nothing, "", CStr(v))
                 If s.StartsWith("=") Then
-                    Dim cell = Worksheet.GetCell(R1, C1, True)
-                    cell.Value = Nothing
-                    cell.Formula = s
+                    Worksheet.GetCell(R1, C1, True).Formula = s
                 Else
                     Value = s
                 End If

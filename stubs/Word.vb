@@ -237,6 +237,13 @@ Namespace Microsoft.Office.Interop.Word
             End Get
         End Property
 
+        ''' <summary>1 for a top-level table, 2 for a table nested in one of its cells, and so on.</summary>
+        Public ReadOnly Property NestingLevel As Integer
+            Get
+                Return Doc.CellChain(Range.Start).FindIndex(Function(c) c.Table Is Me) + 1
+            End Get
+        End Property
+
         ''' <summary>Tables nested directly inside this table's cells, in document order.</summary>
         Public ReadOnly Property Tables As Tables
             Get

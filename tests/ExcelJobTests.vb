@@ -78,6 +78,10 @@ Public Class ExcelJobTests
         FillSheet()
         Dim doc = AddInHost.ThreeTables()
         Dim table = doc.Tables(2)
+        ' A table nested in another cell leaves the cursor's cell in the outer table, which is filled.
+        table.Cell(2, 2).AddTable(1, 1)
+        ' B1 is a formula; its value is written, not the formula.
+        _book.Sheets("Main").Range("B1").Formula = "=LOWER(""B"")"
         table.Cell(2, 1).Text = "old"
         table.Cell(1, 2).Text = "xx"
         table.Cell(1, 2).HighlightColorIndex = Word.WdColorIndex.wdYellow
@@ -95,10 +99,16 @@ Public Class ExcelJobTests
         Dim doc = AddInHost.ThreeTables()
         Dim outer = doc.Tables(1).Cell(1, 1)
         outer.AddTable(1, 1)
-        Dim nested = outer.AddTable(2, 2)
+        Dim nested = outer.AddTable(2, 3)
         nested.Cell(1, 2).Text = "keep"
-        ' Row 1 now holds two neighbours in the default colour: b belongs to a's run and is skipped.
-        _book.Sheets("Main").Range("B1").Font.Color = 0
+        ' Row 1: a, b, x in the default colour, so b and x belong to a's run and are skipped.
+        ' Row 2: c and d blue, so d is skipped; f has the colour of x above it and is not written.
+        Dim main = _book.Sheets("Main")
+        main.Range("B1").Font.Color = 0
+        main.Range("C1").Value = "x"
+        main.Range("A2").Font.Color = RGB(0, 0, 255)
+        main.Range("C2").Value = "f"
+        _excel.Selection = main.Range("D5:F6")
         Dim host As New AddInHost(doc)
         nested.Cell(1, 1).Range.Select()
         host.Word.Selection.Collapse(1)
@@ -106,7 +116,7 @@ Public Class ExcelJobTests
         Dim click As New Threading.Thread(Sub() host.Ribbon.ButtonEight.PerformClick()) With {.IsBackground = True}
         click.Start()
         Assert.True(click.Join(10000), "FillTableFromSheet did not return")
-        Assert.Equal({"a", "keep", "", "d"}, {nested.Cell(1, 1).Text, nested.Cell(1, 2).Text, nested.Cell(2, 1).Text, nested.Cell(2, 2).Text})
+        Assert.Equal({"a", "keep", "", "c", "", ""}, {nested.Cell(1, 1).Text, nested.Cell(1, 2).Text, nested.Cell(1, 3).Text, nested.Cell(2, 1).Text, nested.Cell(2, 2).Text, nested.Cell(2, 3).Text})
         Assert.Equal("2", nested.ID)
         Assert.True(host.Word.ScreenUpdating)
         Assert.True(_excel.ScreenUpdating)
@@ -149,10 +159,22 @@ Public Class ExcelJobTests
         Dim doc = host.Word.ActiveDocument
         doc.Tables(1).Cell(1, 1).Range.Select()
         host.Word.Selection.Collapse(1)
-        _excel.Selection = _book.Sheets("Main").Range("A1:B2")
+        _excel.Selection = _book.Sheets("Main").Range("A1:A2")
         ' Its errors are skipped one by one, so it still ends by turning screen updating back on.
+        ' What it writes lands in the selection's shape: two rows of one column.
         host.Ribbon.ButtonThree.PerformClick()
         Assert.True(host.Word.ScreenUpdating)
         Assert.True(_excel.ScreenUpdating)
+        Assert.NotEqual("", doc.Tables(1).Cell(2, 1).Text)
+        Assert.Equal("", doc.Tables(1).Cell(1, 2).Text)
+        ' In a nested table its run count stops at the selection's last column.
+        Dim nested = doc.Tables(3).Cell(1, 1).AddTable(2, 2)
+        nested.Cell(1, 1).Range.Select()
+        host.Word.Selection.Collapse(1)
+        Dim click As New Threading.Thread(Sub() host.Ribbon.ButtonThree.PerformClick()) With {.IsBackground = True}
+        click.Start()
+        Assert.True(click.Join(10000), "FillTableFromExcel did not return")
+        _excel.Quit()
+        Assert.Equal({"Code Sheet is missing."}, AddInHost.Click(host.Ribbon.ButtonThree))
     End Sub
 End Class

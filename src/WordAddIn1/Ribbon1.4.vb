@@ -31,6 +31,10 @@ Partial Public Class Ribbon1
         ExcelApp = GetObject(, "Excel.Application")
 
         ExcelWkBk = ExcelApp.ActiveWorkbook
+        If ExcelWkBk Is Nothing Then
+            MsgBox("Code Sheet is missing.")
+            Exit Sub
+        End If
         ' A count of exactly 1 non-empty cell is taken to mean no patterns are set, so only the
         ' warning is shown and nothing is copied.
         If (ExcelWkBk.Application.WorksheetFunction.CountA(OfficeObjects.FirstCacheObject)) = 1 Then
@@ -65,7 +69,8 @@ Partial Public Class Ribbon1
             If WordTableIndex > 0 Then
 
                 ' 0805 for column inside table 
-                If WdApp.ActiveDocument.Tables(WordTableIndex).Tables.Count = 0 Then
+                ' A cursor in the outer table itself, beside nested tables, fills the outer table.
+                If WdApp.ActiveDocument.Tables(WordTableIndex).Tables.Count = 0 OrElse WdApp.Selection.Tables(1).NestingLevel = 1 Then
 
                     ' The cursor cell's row and column are the anchor: Word cell (Col + WordRow -
                     ' 1, Row + WordColm - 1), so with the cursor at row 2, column 3, Col = 1 and
@@ -77,10 +82,10 @@ Partial Public Class Ribbon1
                     NumberOfColumns = ExcelWkBk.Application.Selection.Columns.Count
                     NumberOfRows = ExcelWkBk.Application.Selection.Rows.Count
 
-                    For Col = 1 To NumberOfColumns
-                        For Row = 1 To NumberOfRows
+                    For Col = 1 To NumberOfRows
+                        For Row = 1 To NumberOfColumns
 
-                            If Row <= NumberOfRows - i Then
+                            If Row <= NumberOfColumns - i Then
                                 ' A cell whose formula equals the one in the preceding row is
                                 ' skipped, so a repeated formula is written once.
                                 If CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula <> CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col - 1, Row), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula Then
@@ -147,7 +152,7 @@ Partial Public Class Ribbon1
 
 
                         Next Row
-                        ' The run counter starts again for each column.
+                        ' The run counter starts again for each row.
                         i = 0
 
                     Next Col
@@ -170,11 +175,11 @@ Partial Public Class Ribbon1
                     NumberOfRows = ExcelWkBk.Application.Selection.Rows.Count
 
 
-                    For Col = 1 To NumberOfColumns
-                        For Row = 1 To NumberOfRows
+                    For Col = 1 To NumberOfRows
+                        For Row = 1 To NumberOfColumns
 
-                            If Row <= NumberOfRows - i Then
-                                If CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula <> CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col - 1, Row), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula Then
+                            If Row <= NumberOfColumns - i Then
+                                If CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula <> CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col - 1, Row + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula Then
 
                                     CellValue = CStr(CallByName(CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914551), CallType.Get), ResourceStrings.GetResourceString(-1402916962), CallType.Get))
                                     For h As Object = 1 To OfficeObjects.FirstCacheObject.Columns.Count
@@ -217,12 +222,12 @@ Partial Public Class Ribbon1
                             ' Counts how many following cells repeat this formula; with three
                             ' equal formulas in a row i reaches 2, and 138 shortens the remaining
                             ' range by that much.
-                            Do While CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula = CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + 1 + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula
+                            Do While Row + i < NumberOfColumns AndAlso CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula = CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + 1 + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula
                                 i = i + 1
                             Loop
 
                         Next Row
-                        ' The run counter carries across rows within a column and is cleared only
+                        ' The run counter carries across the columns of a row and is cleared only
                         ' here.
                         i = 0
 

@@ -51,7 +51,9 @@ Partial Public Class Ribbon1
         ' wdTable stays 0 unless the cursor is a plain insertion point inside a table, and then
         ' nothing is copied.
         If wdTable > 0 Then
-            If appWord.ActiveDocument.Tables(wdTable).Tables.Count = 0 Then
+            ' A table without nested tables, or a cursor in the outer table itself, is filled
+            ' directly; a cursor in a nested table fills that nested table.
+            If appWord.ActiveDocument.Tables(wdTable).Tables.Count = 0 OrElse appWord.Selection.Tables(1).NestingLevel = 1 Then
                 ' Sheet cell (index, i) goes to table cell (xr + index - 1, yr + i - 1); with the
                 ' cursor at row 2, column 3, sheet cell (1, 1) lands in (2, 3).
                 xr = appWord.Selection.Range.Information(Word.WdInformation.wdEndOfRangeRowNumber)
@@ -83,9 +85,9 @@ Partial Public Class Ribbon1
                                         End While
                                         appWord.ActiveDocument.Tables(wdTable).Cell(xr + index - 1, yr + i - 1).Range.Select()
                                         appWord.Selection.Collapse(1)
-                                        appWord.Selection.TypeText(Trim(wbExcel.ActiveSheet.Cells(index, i + a).FormulaR1C1))
+                                        appWord.Selection.TypeText(Trim(wbExcel.ActiveSheet.Cells(index, i + a).Text))
                                     Else
-                                        appWord.ActiveDocument.Tables(wdTable).Cell(xr + index - 1, yr + i - 1).Range.Text = Trim(wbExcel.ActiveSheet.Cells(index, i + a).FormulaR1C1)
+                                        appWord.ActiveDocument.Tables(wdTable).Cell(xr + index - 1, yr + i - 1).Range.Text = Trim(wbExcel.ActiveSheet.Cells(index, i + a).Text)
                                     End If
                                 End If
                             End If
@@ -106,7 +108,7 @@ Partial Public Class Ribbon1
                 For index = 1 To row
                     For i = 1 To col
                         If i <= col - a Then
-                            If wbExcel.ActiveSheet.Cells(index, i).Font.Color <> wbExcel.ActiveSheet.Cells(index - 1, i).Font.Color Then
+                            If wbExcel.ActiveSheet.Cells(index, i + a).Font.Color <> wbExcel.ActiveSheet.Cells(index - 1, i + a).Font.Color Then
                                 If wbExcel.ActiveSheet.Cells(index, i + a).FormulaR1C1 IsNot Nothing Then
                                     If appWord.ActiveDocument.Tables(wdTable).Tables(appWord.Selection.Tables(1).ID).Cell(xr + index - 1, yr + i - 1).Range.HighlightColorIndex = appWord.Options.DefaultHighlightColorIndex And appWord.Options.DefaultHighlightColorIndex <> 0 Then
                                         Dim tara As Integer
