@@ -852,9 +852,17 @@ Namespace Microsoft.Office.Interop.Word
             Return True
         End Function
 
-        ''' <summary>Enumerates a snapshot, so deleting inside the loop deletes every one.</summary>
+        ''' <summary>Walks the live collection by position, so deleting inside the loop moves the next one into the place just visited.</summary>
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Visible().GetEnumerator()
+            Return ByPosition().GetEnumerator()
+        End Function
+
+        Private Iterator Function ByPosition() As IEnumerable(Of Bookmark)
+            Dim i = 1
+            While i <= Count
+                Yield Item(i)
+                i += 1
+            End While
         End Function
     End Class
 

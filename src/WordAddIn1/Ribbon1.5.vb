@@ -21,8 +21,9 @@ Namespace WordAddIn1
             If result = MsgBoxResult.Cancel Then
                 Exit Sub
             End If
-            For Each mybookmark In myWord.ActiveDocument.Bookmarks
-                mybookmark.Delete()
+            ' From the last one back, so each deletion leaves the ones still to come in place.
+            For i = myWord.ActiveDocument.Bookmarks.Count To 1 Step -1
+                myWord.ActiveDocument.Bookmarks(i).Delete()
             Next
             MsgBox("书签已清除。", vbOKOnly)
         End Sub
@@ -36,9 +37,13 @@ Namespace WordAddIn1
 
             Dim oWB As Excel.Workbook
             ' Attaches to an already running Excel. Under Resume Next a failure leaves oXLApp
-            ' unset and the handler continues.
+            ' and oWB unset, and the check below ends the command.
             oXLApp = DirectCast(GetObject(, "Excel.Application"), Excel.Application)
             oWB = oXLApp.ActiveWorkbook
+            If oWB Is Nothing Then
+                MsgBox("该文件不存在，请先打开坐标表模板.xls")
+                Exit Sub
+            End If
 
             Dim xl_sheet, exceltext, runsheet As String
             Dim myWord As Word.Application
@@ -78,7 +83,7 @@ Namespace WordAddIn1
                     Application.DoEvents()
                     ' Names must hold at least two underscores: part 1 is the sheet key and part 2
                     ' the range address, e.g. "b_Main_C4" gives key "Main" and range "C4".
-                    If InStr(mybookmark.Name, "_") > 0 Then
+                    If UBound(Split(mybookmark.Name, "_")) >= 2 Then
                         xl_sheet = Split(mybookmark.Name, "_")(1)
                         exceltext = Split(mybookmark.Name, "_")(2)
                         For k = 1 To OfficeObjects.FirstCacheObject.Columns.Count
@@ -102,7 +107,7 @@ Namespace WordAddIn1
                 ' are skipped, so execution still reaches this point.
                 myWord.Application.ScreenUpdating = True
                 oWB.Application.ScreenUpdating = True
-                ProgressBar1.Visible = False
+                ProgressBar1.Close()
                 MsgBox("填写Excel已完成，耗时：" & Format(DateAndTime.Timer - sTime, "0") & " 秒  ")
             End If
         End Sub

@@ -58,9 +58,9 @@ Partial Public Class Ribbon1
         End If
         clTest = Nothing
         If nb_tb > 0 Then
-            ' A table without nested tables is filled directly; otherwise the nested table holding
-            ' the cursor is filled.
-            If get_rg.ActiveDocument.Tables(nb_tb).Tables.Count = 0 Then
+            ' A table without nested tables, or a cursor in the outer table itself, is filled
+            ' directly; otherwise the nested table holding the cursor is filled.
+            If get_rg.ActiveDocument.Tables(nb_tb).Tables.Count = 0 OrElse get_rg.Selection.Tables(1).NestingLevel = 1 Then
                 Dim lgg As Integer
                 ' The cursor cell anchors the copy: Excel selection cell (cpt, var_addlg) goes to
                 ' Word cell (lgg + cpt - 1, lg + var_addlg - 1). Example: a cursor at row 3,
@@ -100,7 +100,7 @@ Partial Public Class Ribbon1
                                     ' configured d2 value, the cell is emptied and retyped instead
                                     ' of having Range.Text replaced. An empty d2 never takes this
                                     ' path.
-                                    If get_rg.ActiveDocument.Tables(nb_tb).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 And CheckBox1.Checked = True And SettingsAccess.Settings.d2 <> String.Empty Then
+                                    If SettingsAccess.Settings.d2 <> String.Empty AndAlso CheckBox1.Checked = True AndAlso get_rg.ActiveDocument.Tables(nb_tb).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 Then
                                         Dim llt As Integer
                                         llt = Len(get_rg.ActiveDocument.Tables(nb_tb).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Text)
                                         get_rg.ActiveDocument.Tables(nb_tb).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Select()
@@ -158,15 +158,15 @@ lbl:
 
                     For var_addlg = 1 To j
                         If var_addlg <= (j - decal) Then
-                            If CallByName(CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt, var_addlg), ResourceStrings.GetResourceString(-1402914535), CallType.Get), ResourceStrings.GetResourceString(-1402920793), CallType.Get) <>
-                                CallByName(CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt - 1, var_addlg), ResourceStrings.GetResourceString(-1402914535), CallType.Get), ResourceStrings.GetResourceString(-1402920793), CallType.Get) Then
+                            If CallByName(CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt, var_addlg + decal), ResourceStrings.GetResourceString(-1402914535), CallType.Get), ResourceStrings.GetResourceString(-1402920793), CallType.Get) <>
+                                CallByName(CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt - 1, var_addlg + decal), ResourceStrings.GetResourceString(-1402914535), CallType.Get), ResourceStrings.GetResourceString(-1402920793), CallType.Get) Then
                                 ' Every lookup takes the nested table from the current selection,
                                 ' so the selection must stay inside that table; the retype path
                                 ' below only selects cells of that same table.
                                 If Trim(Replace(Replace(get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Text, Chr(13), String.Empty), Chr(7), String.Empty)) = Trim(CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt, var_addlg + decal), ResourceStrings.GetResourceString(-1402914627), CallType.Get)) And CheckBox2.Checked = True Then GoTo lbl2
                                 If CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt, var_addlg + decal), ResourceStrings.GetResourceString(-1402914372), CallType.Get) IsNot Nothing Or CheckBox3.Checked = False Then
 
-                                    If get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 And CheckBox1.Checked = True And SettingsAccess.Settings.d2 <> String.Empty Then
+                                    If SettingsAccess.Settings.d2 <> String.Empty AndAlso CheckBox1.Checked = True AndAlso get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 Then
                                         Dim llt As Integer
                                         llt = Len(get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Text)
                                         get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Select()
@@ -193,7 +193,7 @@ lbl2:
                         ' right, so later Word columns read Excel columns shifted right by decal.
                         ' Example: in a 4-column row where only columns 2 and 3 compare equal,
                         ' decal becomes 1 after column 2, so Word column 3 takes Excel column 4.
-                        Do While CallByName(CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt, var_addlg + decal), ResourceStrings.GetResourceString(-1402914535), CallType.Get), ResourceStrings.GetResourceString(-1402920793), CallType.Get) =
+                        Do While var_addlg + decal < j AndAlso CallByName(CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt, var_addlg + decal), ResourceStrings.GetResourceString(-1402914535), CallType.Get), ResourceStrings.GetResourceString(-1402920793), CallType.Get) =
                             CallByName(CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt, var_addlg + 1 + decal), ResourceStrings.GetResourceString(-1402914535), CallType.Get), ResourceStrings.GetResourceString(-1402920793), CallType.Get)
                             decal = decal + 1
                         Loop

@@ -68,7 +68,8 @@ Partial Public Class Ribbon1
             End If
         End With
         If odst > 0 Then
-            If app.ActiveDocument.Tables(odst).Tables.Count = 0 Then
+            ' A cursor in the outer table itself, beside nested tables, fills the outer table.
+            If app.ActiveDocument.Tables(odst).Tables.Count = 0 OrElse app.Selection.Tables(1).NestingLevel = 1 Then
                 ' Excel cell (i, j) maps to Word cell (RowM + i - 1, Col + j - 1). With the caret
                 ' at row 3, column 2, Excel (2, 3) goes to Word (4, 4).
                 RowM = (app.Selection.Range.Information(word.WdInformation.wdEndOfRangeRowNumber))
@@ -93,7 +94,7 @@ Partial Public Class Ribbon1
                                         ' When CheckBox3 is checked, a cell without this property
                                         ' ends the lookup without writing anything.
                                         If Not CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914372), CallType.Get) Is Nothing Or CheckBox3.Checked = False Then
-                                            If app.ActiveDocument.Tables(odst).Cell(RowM + i - 1, Col + j - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 And CheckBox1.Checked = True And SettingsAccess.Settings.d2 <> "" Then
+                                            If SettingsAccess.Settings.d2 <> "" AndAlso CheckBox1.Checked = True AndAlso app.ActiveDocument.Tables(odst).Cell(RowM + i - 1, Col + j - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 Then
 
 
                                                 ' Range.Text of a cell ends with the two-character
@@ -152,7 +153,7 @@ Partial Public Class Ribbon1
 
                     For j = 1 To RowAdd
                         If j <= (RowAdd - AdjCount) Then
-                            If CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value <> CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i - 1, j), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value Then
+                            If CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value <> CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i - 1, j + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value Then
 
                                 CellCode = CStr(CallByName(CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914551), CallType.Get), ResourceStrings.GetResourceString(-1402916962), CallType.Get))
                                 For k = 1 To CallByName(OfficeObjects.FirstCacheObject, ResourceStrings.GetResourceString(-1402913316), CallType.Get).Count
@@ -163,7 +164,7 @@ Partial Public Class Ribbon1
 
                                         If Not CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914372), CallType.Get) Is Nothing Or CheckBox3.Checked = False Then
 
-                                            If app.ActiveDocument.Tables(odst).Tables((app.Selection.Tables.Item(1).ID)).Cell(RowM + i - 1, Col + j - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 And CheckBox1.Checked = True And SettingsAccess.Settings.d2 <> "" Then
+                                            If SettingsAccess.Settings.d2 <> "" AndAlso CheckBox1.Checked = True AndAlso app.ActiveDocument.Tables(odst).Tables((app.Selection.Tables.Item(1).ID)).Cell(RowM + i - 1, Col + j - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 Then
                                                 CellInt = Len(app.ActiveDocument.Tables(odst).Tables(app.Selection.Tables(1).ID).Cell(RowM + i - 1, Col + j - 1).Range.Text)
                                                 app.ActiveDocument.Tables(odst).Tables(app.Selection.Tables(1).ID).Cell(RowM + i - 1, Col + j - 1).Range.Select()
                                                 app.Selection.Collapse(1)
@@ -194,7 +195,7 @@ Partial Public Class Ribbon1
                         ' raising AdjCount, so later reads use column j + AdjCount and the row
                         ' ends early. For a row A, A, B: at j = 1 AdjCount becomes 1, and at j = 2
                         ' column 3 (B) is written into Word column Col + 1.
-                        Do While CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value = CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + 1 + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value
+                        Do While j + AdjCount < RowAdd AndAlso CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value = CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + 1 + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value
                             AdjCount = AdjCount + 1
                         Loop
                     Next

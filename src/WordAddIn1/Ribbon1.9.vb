@@ -90,8 +90,9 @@ Partial Public Class Ribbon1
         doc.ActiveDocument.Bookmarks.ShowHidden = True
 
         If MsgBox(ResourceStrings.GetResourceString(-1402912788), 1) = MsgBoxResult.Cancel Then Exit Sub
-        For Each bm In doc.ActiveDocument.Bookmarks
-            CallByName(bm, ResourceStrings.GetResourceString(-1402912879), CallType.Method)
+        ' From the last one back, so each deletion leaves the ones still to come in place.
+        For bm = doc.ActiveDocument.Bookmarks.Count To 1 Step -1
+            CallByName(doc.ActiveDocument.Bookmarks(bm), ResourceStrings.GetResourceString(-1402912879), CallType.Method)
 
         Next
         MsgBox(ResourceStrings.GetResourceString(-1402914324))
