@@ -141,8 +141,9 @@ Partial Public Class Ribbon1
         On Error Resume Next
         Dim app As Word.Application = WordAppProvider.ThisAddIn.Application
         '批量删除selectedbm（因为包含删除的目的）
-        For Each xs As Object In app.Selection.Bookmarks
-            CallByName(xs, ResourceStrings.GetResourceString(-1402913545), CallType.Method)
+        ' From the last one back, so each deletion leaves the ones still to come in place.
+        For xs As Integer = app.Selection.Bookmarks.Count To 1 Step -1
+            CallByName(app.Selection.Bookmarks(xs), ResourceStrings.GetResourceString(-1402913545), CallType.Method)
         Next
         MsgBox(ResourceStrings.GetResourceString(-1402914324))
     End Sub
