@@ -25,7 +25,13 @@ Friend NotInheritable Class AddInHost
 
     ''' <summary>Runs the action; each message box is read and answered in turn (OK when no answer is left), other modal dialogs get OK.</summary>
     Public Shared Function Answer(ByVal action As Action, ParamArray answers() As DialogResult) As List(Of String)
+        Return Answer(action, answers, New DialogResult() {})
+    End Function
+
+    ''' <summary>As Answer, and the other modal dialogs (colour pickers) are answered in turn by picks (OK when none is left).</summary>
+    Public Shared Function Answer(ByVal action As Action, ByVal answers() As DialogResult, ByVal picks() As DialogResult) As List(Of String)
         Dim texts As New List(Of String)
+        Dim dialogs = 0
         Dim seen As New HashSet(Of Form)
         Dim timer As New Timer With {.Interval = 30}
         AddHandler timer.Tick, Sub()
@@ -35,7 +41,10 @@ Friend NotInheritable Class AddInHost
                                        If Not f.Visible OrElse seen.Contains(f) OrElse (field Is Nothing AndAlso Not isDialog) Then Continue For
                                        seen.Add(f)
                                        If field Is Nothing Then
-                                           f.DialogResult = DialogResult.OK
+                                           ' One ColorDialog may be shown again (two picks); once hidden it is answered anew.
+                                           AddHandler f.VisibleChanged, Sub() If Not f.Visible Then seen.Remove(f)
+                                           dialogs += 1
+                                           f.DialogResult = If(dialogs <= picks.Length, picks(dialogs - 1), DialogResult.OK)
                                        Else
                                            texts.Add(CStr(field.GetValue(f)))
                                            f.DialogResult = If(texts.Count <= answers.Length, answers(texts.Count - 1), DialogResult.OK)

@@ -32,4 +32,23 @@ Public Class YanseTests
         Assert.Equal({"恢复默认设置成功"}, AddInHost.Answer(Sub() restoreButton.PerformClick()))
         Assert.Equal(saved, Numbers(form))
     End Sub
+
+    <Fact>
+    Public Sub RegionRowsKeepBothColumnsWhenNothingIsStoredOrAPickIsCancelled()
+        Dim host As New AddInHost(AddInHost.ThreeTables())
+        host.Ribbon.ButtonFifteen.PerformClick()
+        Dim form = AddInHost.OpenForm(Of WordAddIn1.yanse)()
+        Dim saveButton = form.Controls.OfType(Of Button)().Single(Function(b) b.Text = "保存设置")
+        Dim restoreButton = form.Controls.OfType(Of Button)().Single(Function(b) b.Text = "恢复默认")
+        ' Nothing has been saved yet, so restoring leaves no rows.
+        Assert.Equal({"恢复默认设置成功"}, AddInHost.Answer(Sub() restoreButton.PerformClick()))
+        Assert.Empty(form.RegionList.Items)
+        ' The font pick is cancelled; the new row still gets its font column and saves.
+        AddInHost.Answer(Sub() form.AddColorButton.PerformClick(), New DialogResult() {}, {DialogResult.OK, DialogResult.Cancel})
+        Assert.Equal(3, form.RegionList.Items(0).SubItems.Count)
+        Assert.Equal({"选项保存成功"}, AddInHost.Answer(Sub() saveButton.PerformClick()))
+        Dim saved = Numbers(form)
+        AddInHost.Answer(Sub() restoreButton.PerformClick())
+        Assert.Equal(saved, Numbers(form))
+    End Sub
 End Class

@@ -11,8 +11,8 @@ Public Class yanse
     End Sub
     '添加区域
     Private Sub btnSetColor_Click(sender As System.Object, e As System.EventArgs) Handles AddColorButton.Click
-        ' One dialog serves both picks, so the second opens preset to the first choice. Each
-        ' accepted pick appends one subitem, so the columns follow the order of acceptance.
+        ' One dialog serves both picks, so the second opens preset to the first choice. Each pick
+        ' appends one subitem; a cancelled pick leaves its column uncoloured.
         Dim colorDialog1 As New ColorDialog
         Dim num As Integer = RegionList.Items.Count '得到区域的个数
         ' The new row is numbered count + 1, continuing the 1-based numbering.
@@ -23,11 +23,15 @@ Public Class yanse
         If colorDialog1.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
             '将选中的背景颜色赋给添加Item的SubItem
             item.SubItems.Add(String.Empty).BackColor = colorDialog1.Color
+        Else
+            item.SubItems.Add(String.Empty)
         End If
         '通过颜色对话框选择字体颜色
         If colorDialog1.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
             '将选中的字体颜色赋给添加Item的SubItem
             item.SubItems.Add(String.Empty).BackColor = colorDialog1.Color
+        Else
+            item.SubItems.Add(String.Empty)
         End If
     End Sub
 
@@ -206,8 +210,9 @@ Public Class yanse
         Dim colorDialog1 As New ColorDialog
 
         RegionList.Items.Clear()
-        ' This discards unsaved edits and rebuilds from the stored settings.
-        Dim cols = New JavaScriptSerializer().Deserialize(Of String()())(MySettings.Default.TextSettingOne)
+        ' This discards unsaved edits and rebuilds from the stored settings; with none stored yet
+        ' the list is left empty.
+        Dim cols = If(New JavaScriptSerializer().Deserialize(Of String()())(MySettings.Default.TextSettingOne), New String()() {})
         Dim i As Integer
         For i = 0 To cols.Length - 1
             Dim lstv As New ListViewItem(cols(i)(0))
