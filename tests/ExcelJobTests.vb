@@ -141,6 +141,44 @@ Public Class ExcelJobTests
     End Sub
 
     <Fact>
+    Public Sub ExcelChangeShiftsEachBookmarkOnceAndRemovesThoseInTheDeletedCells()
+        Dim doc = AddInHost.ThreeTables()
+        doc.Bookmarks.Add("REXCELMainRC5", doc.Range(0, 2))
+        doc.Bookmarks.Add("REXCELMainRC7", doc.Range(3, 4))
+        Dim host As New AddInHost(doc)
+        host.Ribbon.ButtonSeven.PerformClick()
+        Dim form = AddInHost.OpenForm(Of WordAddIn1.excelchange)()
+        form.SheetLabel.Text = "Main"
+        form.CriteriaLabel.Text = "EXCELMain"
+        Dim apply = Function(range As String, mode As String, action As String)
+                        form.RangeLabel.Text = range
+                        form.ModeComboBox.Text = mode
+                        form.ActionComboBox.Text = action
+                        Return AddInHost.Answer(Sub() form.ApplyButton.PerformClick()).Single()
+                    End Function
+        ' C5 moves onto C7 before C7 has moved on to C9; both keep their own text.
+        Assert.Equal("Done, 2 Excel references ", apply("C3:D4", "Before", "Down"))
+        Assert.Equal({0, 3}, {doc.Bookmarks("REXCELMainRC7").Range.Start, doc.Bookmarks("REXCELMainRC9").Range.Start})
+        ' A single checked cell inserts one row.
+        Assert.Equal("Done, 1 Excel references ", apply("C8", "Before", "Down"))
+        Assert.True(doc.Bookmarks.Exists("REXCELMainRC7"))
+        Assert.True(doc.Bookmarks.Exists("REXCELMainRC10"))
+        ' Deleting rows 7 and 8 removes the bookmarks on both; C10 moves up to C8.
+        doc.Bookmarks.Add("REXCELMainRC8", doc.Range(5, 6))
+        Assert.Equal("Done, 3 Excel references ", apply("C7:D8", "After", "Down"))
+        Assert.Equal({"REXCELMainRC8"}, doc.Bookmarks.Cast(Of Word.Bookmark)().Select(Function(b) b.Name))
+        Assert.Equal(3, doc.Bookmarks("REXCELMainRC8").Range.Start)
+        ' Deleting C3:D8 upwards removes C8 on its last row; D12 moves up to D6.
+        doc.Bookmarks.Add("REXCELMainRD12", doc.Range(0, 2))
+        Assert.Equal("Done, 2 Excel references ", apply("C3:D8", "After", "Range Down"))
+        Assert.Equal({"REXCELMainRD6"}, doc.Bookmarks.Cast(Of Word.Bookmark)().Select(Function(b) b.Name))
+        ' Deleting C6:D6 leftwards removes D6 in its last column; E6 moves left to C6.
+        doc.Bookmarks.Add("REXCELMainRE6", doc.Range(3, 4))
+        Assert.Equal("Done, 2 Excel references ", apply("C6:D6", "After", "Range Right"))
+        Assert.Equal({"REXCELMainRC6"}, doc.Bookmarks.Cast(Of Word.Bookmark)().Select(Function(b) b.Name))
+    End Sub
+
+    <Fact>
     Public Sub HiddenNameCommandsStopWhereTheNameIsNeeded()
         Dim host As New AddInHost(AddInHost.ThreeTables())
         Dim failure = Assert.ThrowsAny(Of Exception)(Sub() host.Ribbon.ButtonTen.PerformClick())

@@ -64,8 +64,8 @@ Public Class excelchange
             End If
         Next
 
-        ' Stripping "$" turns "$C$1:$E$9" into "C1:E9". ApplyButton_Click splits this text on ":",
-        ' so it needs a two-part address; a single cell such as "A1" has no second part.
+        ' Stripping "$" turns "$C$1:$E$9" into "C1:E9". ApplyButton_Click splits this text on ":";
+        ' a single cell such as "A1" is both its first and its last part.
         nowrange = Replace(c.Address(), "$", String.Empty)
         SheetLabel.Text = c.Parent.name
         RangeLabel.Text = nowrange
@@ -96,10 +96,15 @@ Public Class excelchange
             MsgBox("Please check a selection in excel first.")
             Return
         End If
+        If Workbook Is Nothing Then
+            MsgBox("There is no active Excel file ")
+            Return
+        End If
         Dim rowsize As Int32 = Workbook.Application.Range(RangeLabel.Text).Rows.Count
         Dim columnsize As Int32 = Workbook.Application.Range(RangeLabel.Text).Columns.Count
         ffirst = Split(RangeLabel.Text, ":")(0)
-        myval = Split(RangeLabel.Text, ":")(1)
+        ' A single checked cell such as "C5" is its own last cell.
+        myval = Split(RangeLabel.Text, ":").Last()
         ' The range must start with a cell of a one-letter column, such as "C3" in "C3:E9";
         ' "AA3" or a bare "C" is rejected.
         Dim regexItem As New Regex("^[A-Z][0-9]+$")
@@ -117,7 +122,9 @@ Public Class excelchange
             If ActionComboBox.Text = "Down" Then
                 Dim rngt As Object = Workbook.Sheets(SheetLabel.Text).Rows(Workbook.Application.Range(ffirst).Row)
                 rngt.Resize(rowsize).Insert()
-                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                ' Each loop runs over a copy of the bookmark list, because each rename deletes and
+                ' re-adds a bookmark; the live list would skip or revisit some.
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks.Cast(Of Object)().ToList()
                     If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
                         ' Names are read by position between uppercase "R" characters: segment 1
                         ' is compared with the criterion and segment 2 is used as a cell address.
@@ -136,10 +143,11 @@ Public Class excelchange
                             oBookmark.Select()
                             oBookmark.Delete()
                             newname = "R" + myFirstChar + "R" + mylastchar
-                            ' Spaces are appended until the name is free, so a shifted name that
-                            ' collides with an existing bookmark does not reuse that name.
+                            ' An "R" is appended until the name is free, so a shifted name that
+                            ' collides with a bookmark not yet shifted does not reuse that name.
+                            ' The "R" falls outside segment 2, so the final pass drops it.
                             While (wrd.ActiveDocument.Bookmarks.Exists(newname))
-                                newname = newname + " "
+                                newname = newname + "R"
                             End While
                             With wrd.ActiveDocument.Bookmarks
                                 .Add(newname, wrd.Selection.Range)
@@ -153,10 +161,10 @@ Public Class excelchange
                 'end of row down
             ElseIf ActionComboBox.Text = "Right" Then
                 ' The column number comes from ffirst; the column count comes from the whole label
-                ' range, so "C:E" inserts 3 columns before C.
+                ' range, so "C3:E9" inserts 3 columns before C.
                 Dim rngt As Object = Workbook.Sheets(SheetLabel.Text).Columns(Workbook.Application.Range(ffirst).Column)
                 rngt.Resize(, columnsize).Insert()
-                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks.Cast(Of Object)().ToList()
                     If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
                         textrowcolumn = Split(oBookmark.Name, "R")(0)
                         myFirstChar = Split(oBookmark.Name, "R")(1)
@@ -168,7 +176,7 @@ Public Class excelchange
                             oBookmark.Delete()
                             newname = "R" + myFirstChar + "R" + mylastchar
                             While (wrd.ActiveDocument.Bookmarks.Exists(newname))
-                                newname = newname + " "
+                                newname = newname + "R"
                             End While
                             With wrd.ActiveDocument.Bookmarks
                                 .Add(newname, wrd.Selection.Range)
@@ -180,7 +188,7 @@ Public Class excelchange
                 Next
             ElseIf ActionComboBox.Text = "Range Down" Then
                 Workbook.Sheets(SheetLabel.Text).Range(RangeLabel.Text).Insert(excel.XlInsertShiftDirection.xlShiftDown)
-                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks.Cast(Of Object)().ToList()
                     If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
                         textrowcolumn = Split(oBookmark.Name, "R")(0)
                         myFirstChar = Split(oBookmark.Name, "R")(1)
@@ -195,7 +203,7 @@ Public Class excelchange
                             oBookmark.Delete()
                             newname = "R" + myFirstChar + "R" + mylastchar
                             While (wrd.ActiveDocument.Bookmarks.Exists(newname))
-                                newname = newname + " "
+                                newname = newname + "R"
                             End While
                             With wrd.ActiveDocument.Bookmarks
                                 .Add(newname, wrd.Selection.Range)
@@ -207,7 +215,7 @@ Public Class excelchange
                 Next
             ElseIf ActionComboBox.Text = "Range Right" Then
                 Workbook.Sheets(SheetLabel.Text).Range(RangeLabel.Text).Insert(excel.XlInsertShiftDirection.xlShiftToRight)
-                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks.Cast(Of Object)().ToList()
                     If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
                         textrowcolumn = Split(oBookmark.Name, "R")(0)
                         myFirstChar = Split(oBookmark.Name, "R")(1)
@@ -222,7 +230,7 @@ Public Class excelchange
                             oBookmark.Delete()
                             newname = "R" + myFirstChar + "R" + mylastchar
                             While (wrd.ActiveDocument.Bookmarks.Exists(newname))
-                                newname = newname + " "
+                                newname = newname + "R"
                             End While
                             With wrd.ActiveDocument.Bookmarks
                                 .Add(newname, wrd.Selection.Range)
@@ -237,24 +245,24 @@ Public Class excelchange
             If ActionComboBox.Text = "Down" Then
                 Dim rngt As Object = Workbook.Sheets(SheetLabel.Text).Rows(Workbook.Application.Range(ffirst).Row)
                 rngt.Resize(rowsize).Delete()
-                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks.Cast(Of Object)().ToList()
                     If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
                         textrowcolumn = Split(oBookmark.Name, "R")(0)
                         myFirstChar = Split(oBookmark.Name, "R")(1)
                         mylastchar = Split(oBookmark.Name, "R")(2)
                         If (myFirstChar = CriteriaLabel.Text And Workbook.Application.Range(mylastchar).Row() >= Workbook.Application.Range(ffirst).Row()) Then
-                            ' Rows below the first selected row move up by rowsize. A bookmark on
-                            ' the first row itself loses its bookmark, while its document text
-                            ' stays. With first row 5 and rowsize 2, B9 becomes B7 and B5 is
-                            ' removed.
-                            If (Workbook.Application.Range(mylastchar).Row() > Workbook.Application.Range(ffirst).Row()) Then
+                            ' Rows below the last selected row (myval) move up by rowsize. A
+                            ' bookmark on a deleted row loses its bookmark, while its document text
+                            ' stays. With first row 5 and rowsize 2, B9 becomes B7 and B5 and B6
+                            ' are removed.
+                            If (Workbook.Application.Range(mylastchar).Row() > Workbook.Application.Range(myval).Row()) Then
                                 mylastchar = Replace(Workbook.Application.Range(mylastchar).Offset(-rowsize, 0).Address(), "$", String.Empty)
                                 count = count + 1
                                 oBookmark.Select()
                                 oBookmark.Delete()
                                 newname = "R" + myFirstChar + "R" + mylastchar
                                 While (wrd.ActiveDocument.Bookmarks.Exists(newname))
-                                    newname = newname + " "
+                                    newname = newname + "R"
                                 End While
                                 With wrd.ActiveDocument.Bookmarks
                                     .Add(newname, wrd.Selection.Range)
@@ -272,7 +280,7 @@ Public Class excelchange
             ElseIf ActionComboBox.Text = "Right" Then
                 Dim rngt As Object = Workbook.Sheets(SheetLabel.Text).Columns(Workbook.Application.Range(ffirst).Column)
                 rngt.Resize(, columnsize).Delete()
-                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks.Cast(Of Object)().ToList()
                     If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
                         textrowcolumn = Split(oBookmark.Name, "R")(0)
                         myFirstChar = Split(oBookmark.Name, "R")(1)
@@ -280,7 +288,7 @@ Public Class excelchange
                         If (myFirstChar = CriteriaLabel.Text And Workbook.Application.Range(mylastchar).Column() >= Workbook.Application.Range(ffirst).Column()) Then
                             ' Columns after the last selected column (myval) move left by
                             ' columnsize; columns from the first to the last selected column are
-                            ' removed. With "C:E", G becomes D and D is removed.
+                            ' removed. With "C3:E9", G becomes D and D is removed.
                             If (Workbook.Application.Range(mylastchar).Column() > Workbook.Application.Range(myval).Column()) Then
                                 mylastchar = Replace(Workbook.Application.Range(mylastchar).Offset(0, -columnsize).Address(), "$", String.Empty)
                                 count = count + 1
@@ -288,7 +296,7 @@ Public Class excelchange
                                 oBookmark.Delete()
                                 newname = "R" + myFirstChar + "R" + mylastchar
                                 While (wrd.ActiveDocument.Bookmarks.Exists(newname))
-                                    newname = newname + " "
+                                    newname = newname + "R"
                                 End While
                                 With wrd.ActiveDocument.Bookmarks
                                     .Add(newname, wrd.Selection.Range)
@@ -304,24 +312,24 @@ Public Class excelchange
                 Next
             ElseIf ActionComboBox.Text = "Range Down" Then
                 Workbook.Sheets(SheetLabel.Text).Range(RangeLabel.Text).Delete(excel.XlDeleteShiftDirection.xlShiftUp)
-                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks.Cast(Of Object)().ToList()
                     If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
                         textrowcolumn = Split(oBookmark.Name, "R")(0)
                         myFirstChar = Split(oBookmark.Name, "R")(1)
                         mylastchar = Split(oBookmark.Name, "R")(2)
                         If (myFirstChar = CriteriaLabel.Text And Workbook.Application.Range(mylastchar).Row() >= Workbook.Application.Range(ffirst).Row() And
                             Workbook.Application.Range(mylastchar).Column() >= Workbook.Application.Range(ffirst).Column() And Workbook.Application.Range(mylastchar).Column() <= Workbook.Application.Range(myval).Column()) Then
-                            ' Within the selected columns, rows at or below the last selected row
-                            ' move up by rowsize; rows from the first up to the last are removed.
-                            ' With A3:B5, B8 becomes B5 and B4 is removed.
-                            If (Workbook.Application.Range(mylastchar).Row() >= Workbook.Application.Range(myval).Row()) Then
+                            ' Within the selected columns, rows below the last selected row move
+                            ' up by rowsize; rows from the first through the last are removed.
+                            ' With A3:B5, B8 becomes B5 and B4 and B5 are removed.
+                            If (Workbook.Application.Range(mylastchar).Row() > Workbook.Application.Range(myval).Row()) Then
                                 mylastchar = Replace(Workbook.Application.Range(mylastchar).Offset(-rowsize, 0).Address(), "$", String.Empty)
                                 count = count + 1
                                 oBookmark.Select()
                                 oBookmark.Delete()
                                 newname = "R" + myFirstChar + "R" + mylastchar
                                 While (wrd.ActiveDocument.Bookmarks.Exists(newname))
-                                    newname = newname + " "
+                                    newname = newname + "R"
                                 End While
                                 With wrd.ActiveDocument.Bookmarks
                                     .Add(newname, wrd.Selection.Range)
@@ -337,24 +345,24 @@ Public Class excelchange
                 Next
             ElseIf ActionComboBox.Text = "Range Right" Then
                 Workbook.Sheets(SheetLabel.Text).Range(RangeLabel.Text).Delete(excel.XlDeleteShiftDirection.xlShiftToLeft)
-                For Each oBookmark In wrd.ActiveDocument.Bookmarks
+                For Each oBookmark In wrd.ActiveDocument.Bookmarks.Cast(Of Object)().ToList()
                     If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
                         textrowcolumn = Split(oBookmark.Name, "R")(0)
                         myFirstChar = Split(oBookmark.Name, "R")(1)
                         mylastchar = Split(oBookmark.Name, "R")(2)
                         If (myFirstChar = CriteriaLabel.Text And Workbook.Application.Range(mylastchar).Column() >= Workbook.Application.Range(ffirst).Column() And
                         Workbook.Application.Range(mylastchar).Row() >= Workbook.Application.Range(ffirst).Row() And Workbook.Application.Range(mylastchar).Row() <= Workbook.Application.Range(myval).Row()) Then
-                            ' Within the selected rows, columns at or right of the last selected
-                            ' column move left by columnsize; earlier columns from the first one
-                            ' on are removed.
-                            If (Workbook.Application.Range(mylastchar).Column() >= Workbook.Application.Range(myval).Column()) Then
+                            ' Within the selected rows, columns right of the last selected column
+                            ' move left by columnsize; columns from the first through the last
+                            ' are removed.
+                            If (Workbook.Application.Range(mylastchar).Column() > Workbook.Application.Range(myval).Column()) Then
                                 mylastchar = Replace(Workbook.Application.Range(mylastchar).Offset(0, -columnsize).Address(), "$", String.Empty)
                                 count = count + 1
                                 oBookmark.Select()
                                 oBookmark.Delete()
                                 newname = "R" + myFirstChar + "R" + mylastchar
                                 While (wrd.ActiveDocument.Bookmarks.Exists(newname))
-                                    newname = newname + " "
+                                    newname = newname + "R"
                                 End While
                                 With wrd.ActiveDocument.Bookmarks
                                     .Add(newname, wrd.Selection.Range)
@@ -373,8 +381,8 @@ Public Class excelchange
             End If
         End If
         ' Every EXCEL bookmark is re-added under the name rebuilt from its segments, whether or
-        ' not it moved. This pass does not add to count.
-        For Each oBookmark In wrd.ActiveDocument.Bookmarks
+        ' not it moved, which drops an "R" appended above. This pass does not add to count.
+        For Each oBookmark In wrd.ActiveDocument.Bookmarks.Cast(Of Object)().ToList()
             If InStr(1, oBookmark.Name, "EXCEL") > 0 Then
                 textrowcolumn = Split(oBookmark.Name, "R")(0)
                 myFirstChar = Split(oBookmark.Name, "R")(1)
@@ -383,7 +391,7 @@ Public Class excelchange
                 oBookmark.Delete()
                 cleanname = "R" + myFirstChar + "R" + mylastchar
                 While (wrd.ActiveDocument.Bookmarks.Exists(cleanname))
-                    cleanname = cleanname + " "
+                    cleanname = cleanname + "R"
                 End While
                 With wrd.ActiveDocument.Bookmarks
                     .Add(cleanname, wrd.Selection.Range)
