@@ -65,6 +65,13 @@ Friend NotInheritable Class AddInHost
         Return Answer(Sub() control.PerformClick(), answers)
     End Function
 
+    ''' <summary>Clicks on a background thread, so a click that never returns fails the test instead of hanging it; False after 10 s.</summary>
+    Public Shared Function ClickReturns(ByVal control As RibbonControl) As Boolean
+        Dim click As New Threading.Thread(Sub() control.PerformClick()) With {.IsBackground = True}
+        click.Start()
+        Return click.Join(10000)
+    End Function
+
     ''' <summary>The open form of that type, closing every other non-modal form the command opened.</summary>
     Public Shared Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().Last()

@@ -113,9 +113,7 @@ Public Class ExcelJobTests
         nested.Cell(1, 1).Range.Select()
         host.Word.Selection.Collapse(1)
         ' A skip that runs past the selection never returns, so the click gets a time limit.
-        Dim click As New Threading.Thread(Sub() host.Ribbon.ButtonEight.PerformClick()) With {.IsBackground = True}
-        click.Start()
-        Assert.True(click.Join(10000), "FillTableFromSheet did not return")
+        Assert.True(AddInHost.ClickReturns(host.Ribbon.ButtonEight), "FillTableFromSheet did not return")
         Assert.Equal({"a", "keep", "", "c", "", ""}, {nested.Cell(1, 1).Text, nested.Cell(1, 2).Text, nested.Cell(1, 3).Text, nested.Cell(2, 1).Text, nested.Cell(2, 2).Text, nested.Cell(2, 3).Text})
         Assert.Equal("2", nested.ID)
         Assert.True(host.Word.ScreenUpdating)
@@ -209,9 +207,7 @@ Public Class ExcelJobTests
         Dim nested = doc.Tables(3).Cell(1, 1).AddTable(2, 2)
         nested.Cell(1, 1).Range.Select()
         host.Word.Selection.Collapse(1)
-        Dim click As New Threading.Thread(Sub() host.Ribbon.ButtonThree.PerformClick()) With {.IsBackground = True}
-        click.Start()
-        Assert.True(click.Join(10000), "FillTableFromExcel did not return")
+        Assert.True(AddInHost.ClickReturns(host.Ribbon.ButtonThree), "FillTableFromExcel did not return")
         _excel.Quit()
         Assert.Equal({"Code Sheet is missing."}, AddInHost.Click(host.Ribbon.ButtonThree))
     End Sub
