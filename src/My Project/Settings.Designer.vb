@@ -83,9 +83,8 @@ Namespace My
         End Property
     End Class
 
-    ' My.Settings, also reached as SettingsAccess.Settings.
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
-    Friend Module SettingsAccess
+    Friend Module MySettingsProperty
         Friend ReadOnly Property Settings() As Global.My.MySettings
             Get
                 Return Global.My.MySettings.Default

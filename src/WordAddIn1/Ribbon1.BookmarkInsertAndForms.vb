@@ -165,12 +165,12 @@ Partial Public Class Ribbon1
     Private Sub ToggleRegistrationState(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles CheckBox1.Click
         ' And evaluates both operands. A filled d1 is only reported. An empty d1 is seeded
         ' together with d2 first.
-        If CheckBox1.Checked = True And SettingsAccess.Settings.d1 <> String.Empty Then
-            MsgBox(ResourceStrings.GetResourceString(-1402913773) & SettingsAccess.Settings.d1)
-        ElseIf CheckBox1.Checked = True And SettingsAccess.Settings.d1 = String.Empty Then
-            SettingsAccess.Settings.d1 = ResourceStrings.GetResourceString(-1402913067)
-            SettingsAccess.Settings.d2 = 7
-            MsgBox(ResourceStrings.GetResourceString(-1402913773) & SettingsAccess.Settings.d1)
+        If CheckBox1.Checked = True And My.Settings.d1 <> String.Empty Then
+            MsgBox(ResourceStrings.GetResourceString(-1402913773) & My.Settings.d1)
+        ElseIf CheckBox1.Checked = True And My.Settings.d1 = String.Empty Then
+            My.Settings.d1 = ResourceStrings.GetResourceString(-1402913067)
+            My.Settings.d2 = 7
+            MsgBox(ResourceStrings.GetResourceString(-1402913773) & My.Settings.d1)
         Else
             MsgBox(ResourceStrings.GetResourceString(-1402913736))
         End If

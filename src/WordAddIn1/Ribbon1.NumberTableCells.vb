@@ -94,7 +94,7 @@ Partial Public Class Ribbon1
                                         ' When CheckBox3 is checked, a cell without this property
                                         ' ends the lookup without writing anything.
                                         If Not CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914372), CallType.Get) Is Nothing Or CheckBox3.Checked = False Then
-                                            If SettingsAccess.Settings.d2 <> "" AndAlso CheckBox1.Checked = True AndAlso app.ActiveDocument.Tables(odst).Cell(RowM + i - 1, Col + j - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 Then
+                                            If My.Settings.d2 <> "" AndAlso CheckBox1.Checked = True AndAlso app.ActiveDocument.Tables(odst).Cell(RowM + i - 1, Col + j - 1).Range.HighlightColorIndex = My.Settings.d2 Then
 
 
                                                 ' Range.Text of a cell ends with the two-character
@@ -164,7 +164,7 @@ Partial Public Class Ribbon1
 
                                         If Not CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914372), CallType.Get) Is Nothing Or CheckBox3.Checked = False Then
 
-                                            If SettingsAccess.Settings.d2 <> "" AndAlso CheckBox1.Checked = True AndAlso app.ActiveDocument.Tables(odst).Tables((app.Selection.Tables.Item(1).ID)).Cell(RowM + i - 1, Col + j - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 Then
+                                            If My.Settings.d2 <> "" AndAlso CheckBox1.Checked = True AndAlso app.ActiveDocument.Tables(odst).Tables((app.Selection.Tables.Item(1).ID)).Cell(RowM + i - 1, Col + j - 1).Range.HighlightColorIndex = My.Settings.d2 Then
                                                 CellInt = Len(app.ActiveDocument.Tables(odst).Tables(app.Selection.Tables(1).ID).Cell(RowM + i - 1, Col + j - 1).Range.Text)
                                                 app.ActiveDocument.Tables(odst).Tables(app.Selection.Tables(1).ID).Cell(RowM + i - 1, Col + j - 1).Range.Select()
                                                 app.Selection.Collapse(1)

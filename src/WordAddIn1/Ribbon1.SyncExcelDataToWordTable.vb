@@ -100,7 +100,7 @@ Partial Public Class Ribbon1
                                     ' configured d2 value, the cell is emptied and retyped instead
                                     ' of having Range.Text replaced. An empty d2 never takes this
                                     ' path.
-                                    If SettingsAccess.Settings.d2 <> String.Empty AndAlso CheckBox1.Checked = True AndAlso get_rg.ActiveDocument.Tables(nb_tb).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 Then
+                                    If My.Settings.d2 <> String.Empty AndAlso CheckBox1.Checked = True AndAlso get_rg.ActiveDocument.Tables(nb_tb).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.HighlightColorIndex = My.Settings.d2 Then
                                         Dim llt As Integer
                                         llt = Len(get_rg.ActiveDocument.Tables(nb_tb).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Text)
                                         get_rg.ActiveDocument.Tables(nb_tb).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Select()
@@ -166,7 +166,7 @@ lbl:
                                 If Trim(Replace(Replace(get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Text, Chr(13), String.Empty), Chr(7), String.Empty)) = Trim(CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt, var_addlg + decal), ResourceStrings.GetResourceString(-1402914627), CallType.Get)) And CheckBox2.Checked = True Then GoTo lbl2
                                 If CallByName(CallByName(CallByName(CallByName(cl_rg.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get), ResourceStrings.GetResourceString(-1402914283), CallType.Get, cpt, var_addlg + decal), ResourceStrings.GetResourceString(-1402914372), CallType.Get) IsNot Nothing Or CheckBox3.Checked = False Then
 
-                                    If SettingsAccess.Settings.d2 <> String.Empty AndAlso CheckBox1.Checked = True AndAlso get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.HighlightColorIndex = SettingsAccess.Settings.d2 Then
+                                    If My.Settings.d2 <> String.Empty AndAlso CheckBox1.Checked = True AndAlso get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.HighlightColorIndex = My.Settings.d2 Then
                                         Dim llt As Integer
                                         llt = Len(get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Text)
                                         get_rg.ActiveDocument.Tables(nb_tb).Tables(CInt(get_rg.Selection.Tables(1).ID)).Cell(lgg + cpt - 1, lg + var_addlg - 1).Range.Select()

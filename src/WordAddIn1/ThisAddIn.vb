@@ -10,12 +10,12 @@ Partial Public Class ThisAddIn
 
 
         ' An empty d1 means first run, and only then are defaults written.
-        If SettingsAccess.Settings.d1 = String.Empty Then
+        If My.Settings.d1 = String.Empty Then
 
-            SettingsAccess.Settings.d1 = "level 7"
-            SettingsAccess.Settings.d2 = 7
+            My.Settings.d1 = "level 7"
+            My.Settings.d2 = 7
         End If
-        SettingsAccess.Settings.Save()
+        My.Settings.Save()
 
 
     End Sub
