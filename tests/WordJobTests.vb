@@ -22,7 +22,7 @@ Public Class WordJobTests
         Assert.Equal("mine", My.MySettings.Default.d1)
         Assert.Single(host.Ribbon.Tabs)
         Assert.Equal(7, host.Ribbon.Tabs(0).Groups.Count)
-        Assert.Same(again.AddIn, VSTO880.WordAppProvider.ThisAddIn)
+        Assert.Same(again.AddIn, WordAddIn1.Globals.ThisAddIn)
     End Sub
 
     <Fact>

@@ -29,7 +29,7 @@ Public Class ColorSettingsForm
     ''' per comparison until one matches.
     ''' </summary>
     Private Sub CheckButton_Click(sender As Object, e As EventArgs) Handles CheckButton.Click
-        Dim wordApp As Microsoft.Office.Interop.Word.Application = WordAppProvider.ThisAddIn.Application
+        Dim wordApp As Microsoft.Office.Interop.Word.Application = Globals.ThisAddIn.Application
         If wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdYellow Then
             ColorNameLabel.Text = "黄色"
             ' Each number shown is the integer value of the matched WdColorIndex member, e.g.

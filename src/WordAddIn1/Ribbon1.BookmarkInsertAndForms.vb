@@ -20,7 +20,7 @@ Partial Public Class Ribbon1
         ' From here any failing late-bound call is skipped and the next statement runs. If Excel
         ' cannot be reached, the loops do nothing and the closing message still appears.
         On Error Resume Next
-        Dim app As Word.Application = WordAppProvider.ThisAddIn.Application
+        Dim app As Word.Application = Globals.ThisAddIn.Application
         Dim xlapp As Excel.Application
         Dim X As Excel.Workbook
         Dim m As Integer
@@ -139,7 +139,7 @@ Partial Public Class Ribbon1
         End If
         ' A failure on one bookmark does not stop the rest from being processed.
         On Error Resume Next
-        Dim app As Word.Application = WordAppProvider.ThisAddIn.Application
+        Dim app As Word.Application = Globals.ThisAddIn.Application
         '批量删除selectedbm（因为包含删除的目的）
         ' From the last one back, so each deletion leaves the ones still to come in place.
         For xs As Integer = app.Selection.Bookmarks.Count To 1 Step -1

@@ -11,7 +11,7 @@ Namespace WordAddIn1
             ' runs.
             On Error Resume Next
             Dim myWord As Word.Application
-            myWord = WordAppProvider.ThisAddIn.Application
+            myWord = Globals.ThisAddIn.Application
             ' Hidden bookmarks only appear in the collection while this is set, so they are
             ' deleted as well.
             myWord.ActiveDocument.Bookmarks.ShowHidden = True
@@ -47,7 +47,7 @@ Namespace WordAddIn1
 
             Dim xl_sheet, exceltext, runsheet As String
             Dim myWord As Word.Application
-            myWord = WordAppProvider.ThisAddIn.Application
+            myWord = Globals.ThisAddIn.Application
             Dim Count As Integer
 
             ' A table with exactly one non-empty cell is treated as having no information entered.
@@ -115,7 +115,7 @@ Namespace WordAddIn1
         Private Sub CycleHighlightColor(sender As Object, e As RibbonControlEventArgs) Handles ButtonTwenty.Click
             On Error Resume Next
             Dim myWord As Word.Application
-            myWord = WordAppProvider.ThisAddIn.Application
+            myWord = Globals.ThisAddIn.Application
 
             ' The first true case wins. Each branch writes back the value it just matched, so the
             ' option is left unchanged and the handler only reports it.

@@ -12,7 +12,7 @@ Partial Public Class Ribbon1
         ' restored.
         On Error Resume Next
 
-        Dim WdApp As Word.Application = WordAppProvider.ThisAddIn.Application
+        Dim WdApp As Word.Application = Globals.ThisAddIn.Application
         Dim Selection As Word.Selection
         Dim ExcelApp As Excel.Application
         Dim ExcelWkBk As Excel.Workbook

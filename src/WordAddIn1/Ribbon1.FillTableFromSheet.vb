@@ -11,7 +11,7 @@ Partial Public Class Ribbon1
         ' switched back on at the end.
         On Error Resume Next
 
-        Dim appWord As Word.Application = VSTO880.WordAppProvider.ThisAddIn.Application
+        Dim appWord As Word.Application = Globals.ThisAddIn.Application
 
         Dim Excel As Excel.Application
         ' Attaches to an Excel instance that is already running; no new one is started.

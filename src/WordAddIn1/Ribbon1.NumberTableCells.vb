@@ -36,7 +36,7 @@ Partial Public Class Ribbon1
         ' From here on a failing statement is skipped rather than raised, so a missing Excel
         ' instance leaves wdk as Nothing; the check below relies on that.
         On Error Resume Next
-        app = WordAppProvider.ThisAddIn.Application
+        app = Globals.ThisAddIn.Application
         wdk = CType(GetObject(, "Excel.Application"), excel.Application).ActiveWorkbook '開啟
         If wdk Is Nothing Then
             MsgBox("Code Sheet is missing.")

@@ -9,7 +9,7 @@ Partial Public Class Ribbon1
     ''' Shows one message box per selected paragraph, so a large selection means many clicks.
     ''' </summary>
     Private Sub ReportParagraphType(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles ButtonFourteen.Click
-        Dim titleBar As Microsoft.Office.Interop.Word.Application = WordAppProvider.ThisAddIn.Application
+        Dim titleBar As Microsoft.Office.Interop.Word.Application = Globals.ThisAddIn.Application
         Dim para As Object
         Dim myvar As Boolean
 

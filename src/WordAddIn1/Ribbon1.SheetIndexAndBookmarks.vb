@@ -84,7 +84,7 @@ Partial Public Class Ribbon1
         On Error Resume Next
         Dim doc As Word.Application '宏所在的Application
         Dim bm As Object
-        doc = WordAppProvider.ThisAddIn.Application
+        doc = Globals.ThisAddIn.Application
         ' Hidden bookmarks are left out of the collection unless ShowHidden is True. It is set
         ' before the prompt, so it stays set even when the user cancels.
         doc.ActiveDocument.Bookmarks.ShowHidden = True
@@ -109,7 +109,7 @@ Partial Public Class Ribbon1
         Dim doc As Word.Application '宏所在的Application
         Dim bm As Object
         Dim i As Integer, findnumber As Integer
-        doc = WordAppProvider.ThisAddIn.Application
+        doc = Globals.ThisAddIn.Application
         Dim ExcelApp As Excel.Application
         ExcelApp = GetObject(, ResourceStrings.GetResourceString(-1402915953))
 

@@ -25,7 +25,7 @@ Partial Public Class Ribbon1
         ' is running, GetObject fails, cl_rg stays Nothing and the check below ends the command.
         On Error Resume Next
 
-        Dim get_rg As WordApp = WordAppProvider.ThisAddIn.Application
+        Dim get_rg As WordApp = Globals.ThisAddIn.Application
         Dim cl_rg As Excel.Workbook
         ' GetObject with no path attaches to an Excel instance that is already running.
         Dim cl_WordX As Excel.Application = GetObject(, "Excel.Application")

@@ -32,7 +32,7 @@ Partial Public Class Ribbon1
         On Error Resume Next
         Dim application As Microsoft.Office.Interop.Word.Application
 
-        application = WordAppProvider.ThisAddIn.Application
+        application = Globals.ThisAddIn.Application
 
         With application.Selection
             ' Only a plain cursor inside a table counts; an extended selection is ignored.
@@ -59,7 +59,7 @@ Partial Public Class Ribbon1
     Private Sub WriteFirstCellFromSheet(ByVal sender As Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonTen.Click
         ' Needs an open workbook and at least one table in the active document; this handler has
         ' no error trap.
-        WordAppProvider.ThisAddIn.Application.ActiveDocument.Tables(1).Cell(1, 1).Range.Text = CStr(CallByName(CallByName(CallByName(OfficeObjects.ActiveWorkbook.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(1, 1), ResourceStrings.GetResourceString(-1402914295), CallType.Get))
+        Globals.ThisAddIn.Application.ActiveDocument.Tables(1).Cell(1, 1).Range.Text = CStr(CallByName(CallByName(CallByName(OfficeObjects.ActiveWorkbook.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(1, 1), ResourceStrings.GetResourceString(-1402914295), CallType.Get))
     End Sub
 
     ''复制数据到目标文件的坐标表中，GetObject是用来打开已经打开的excel文件，可以直接定位到它下面
@@ -70,7 +70,7 @@ Partial Public Class Ribbon1
         Dim xlsBook As Excel.Workbook
         Dim iNumWorksheets, iWorksheet As Integer
         Dim aa, i As Integer
-        application = WordAppProvider.ThisAddIn.Application
+        application = Globals.ThisAddIn.Application
         ' Attaches to an already running Excel; if none is running, xlsBook stays Nothing and the
         ' message below is shown.
         xlsApp = GetObject(Class:="Excel.Application")

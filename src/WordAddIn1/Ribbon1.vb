@@ -31,7 +31,7 @@ Private _ribbonSeparator10 As RibbonSeparator
     Public Sub New()
         ' The factory must be a Microsoft.Office.Tools.Factory, or CType throws before the ribbon
         ' is built.
-        MyBase.New(CType(WordAppProvider.Factory, Microsoft.Office.Tools.Factory).GetRibbonFactory())
+        MyBase.New(CType(Globals.Factory, Microsoft.Office.Tools.Factory).GetRibbonFactory())
         InitializeComponent()
     End Sub
 

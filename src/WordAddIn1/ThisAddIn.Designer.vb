@@ -7,7 +7,7 @@ Partial Public NotInheritable Class ThisAddIn
     Public Sub New(ByVal factory As Microsoft.Office.Tools.Word.ApplicationFactory, ByVal serviceProvider As System.IServiceProvider)
         MyBase.New(factory, serviceProvider, "", "")
 
-        WordAppProvider.Factory = factory
+        Globals.Factory = factory
 
     End Sub
 
@@ -24,7 +24,7 @@ Partial Public NotInheritable Class ThisAddIn
     Protected Overrides Sub Initialize()
         MyBase.Initialize()
         Me.Application = Me.GetHostItem(Of Microsoft.Office.Interop.Word.Application)(GetType(Microsoft.Office.Interop.Word.Application), "Application")
-        WordAppProvider.ThisAddIn = Me
+        Globals.ThisAddIn = Me
         System.Windows.Forms.Application.EnableVisualStyles()
         Me.InitializeCachedSettings()
         Me.InitializeComponent()
@@ -92,8 +92,8 @@ Partial Public NotInheritable Class ThisAddIn
 
     <System.Diagnostics.DebuggerNonUserCodeAttribute(), System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "17.0.0.0"), System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Never)> _
     Private Sub InitializeComponent()
-        Me.CustomTaskPanes = WordAppProvider.Factory.CreateCustomTaskPaneCollection(Nothing, Nothing, "", "", Me)
-        Me.SmartTags = WordAppProvider.Factory.CreateSmartTagCollection(Nothing, Nothing, "", "", Me)
+        Me.CustomTaskPanes = Globals.Factory.CreateCustomTaskPaneCollection(Nothing, Nothing, "", "", Me)
+        Me.SmartTags = Globals.Factory.CreateSmartTagCollection(Nothing, Nothing, "", "", Me)
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCodeAttribute(), System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "17.0.0.0"), System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Never)> _
@@ -114,5 +114,13 @@ Partial Public NotInheritable Class ThisAddIn
 
 #End Region
 
+End Class
+
+''' <summary>The add-in's globals: set by ThisAddIn's constructor and Initialize.</summary>
+Friend NotInheritable Class Globals
+    Private Sub New()
+    End Sub
+    Friend Shared Factory As Microsoft.Office.Tools.Word.ApplicationFactory
+    Friend Shared ThisAddIn As ThisAddIn
 End Class
 End Namespace

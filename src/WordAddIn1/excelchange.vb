@@ -28,7 +28,7 @@ Public Class excelchange
             LicenseGuard.ShowRegistration()
             Return
         End If
-        Dim wrd As word.Application = WordAppProvider.ThisAddIn.Application
+        Dim wrd As word.Application = Globals.ThisAddIn.Application
         ' GetObject with no path attaches to an Excel instance that is already running and raises
         ' an error when none is.
         Dim excelapp As excel.Application = CType(GetObject(, "Excel.Application"), excel.Application)
@@ -79,7 +79,7 @@ Public Class excelchange
     ''' failure in the bookmark loop leaves the sheet changed and the bookmarks only partly renamed.
     ''' </summary>
     Private Sub ApplyButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
-        Dim wrd As word.Application = WordAppProvider.ThisAddIn.Application
+        Dim wrd As word.Application = Globals.ThisAddIn.Application
         Dim excelapp As excel.Application = CType(GetObject(, "Excel.Application"), excel.Application)
         Dim Workbook As excel.Workbook = excelapp.ActiveWorkbook
         Dim count As Integer = 0
