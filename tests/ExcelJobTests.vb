@@ -19,8 +19,8 @@ Public Class ExcelJobTests
                                       lines.SetValue("Main", 2, 1)
                                       Return lines
                                   End Function
-        VSTO880.OfficeObjects.FirstCacheObject = Nothing
-        VSTO880.OfficeObjects.SecondCacheObject = Nothing
+        VSTO880.OfficeObjects.IndexSheet = Nothing
+        VSTO880.OfficeObjects.IndexTable = Nothing
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -37,11 +37,11 @@ Public Class ExcelJobTests
         Dim index = _book.Sheets("扫荡数据")
         Assert.Equal(2, _book.Sheets.Count)
         Assert.Equal(2, index.Cells(2, 2).Value)
-        Assert.Same(index, VSTO880.OfficeObjects.FirstCacheObject)
-        Assert.Equal("Main", VSTO880.OfficeObjects.SecondCacheObject(2, 1))
-        VSTO880.OfficeObjects.FirstCacheObject = Nothing
+        Assert.Same(index, VSTO880.OfficeObjects.IndexSheet)
+        Assert.Equal("Main", VSTO880.OfficeObjects.IndexTable(2, 1))
+        VSTO880.OfficeObjects.IndexSheet = Nothing
         Assert.Equal({"已获取扫荡数据表坐标"}, AddInHost.Click(host.Ribbon.ButtonFour))
-        Assert.Same(index, VSTO880.OfficeObjects.FirstCacheObject)
+        Assert.Same(index, VSTO880.OfficeObjects.IndexSheet)
         Assert.Equal(2, _book.Sheets.Count)
         _excel.Quit()
         Assert.Equal({"该文件不存在，请先打开坐标表模板.xls"}, AddInHost.Click(host.Ribbon.ButtonFour))

@@ -29,7 +29,7 @@ Partial Public Class Ribbon1
         xlapp = GetObject(, ResourceStrings.GetResourceString(-1402915953))
         X = xlapp.ActiveWorkbook
         ' A count of exactly 1 stops the run. Any other count continues.
-        If X.Application.WorksheetFunction.CountA(OfficeObjects.FirstCacheObject) = 1 Then
+        If X.Application.WorksheetFunction.CountA(OfficeObjects.IndexSheet) = 1 Then
             MsgBox(ResourceStrings.GetResourceString(-1402914393), vbOKOnly)
             Exit Sub
         End If
@@ -67,13 +67,13 @@ Partial Public Class Ribbon1
                                             ResourceStrings.GetResourceString(-1402916962), CallType.Get))
                         ' The first lookup entry whose pattern matches f ends the search through
                         ' both branches below, so each cell yields at most one bookmark.
-                        For a = 1 To CallByName(CallByName(OfficeObjects.FirstCacheObject, ResourceStrings.GetResourceString(-1402913585), CallType.Get),
+                        For a = 1 To CallByName(CallByName(OfficeObjects.IndexSheet, ResourceStrings.GetResourceString(-1402913585), CallType.Get),
                                                 ResourceStrings.GetResourceString(-1402914445), CallType.Get)
                             '判断q值包含
-                            If f Like OfficeObjects.SecondCacheObject(2, a) Then
+                            If f Like OfficeObjects.IndexTable(2, a) Then
                                 ' The matching entry's first field supplies the name part for the
                                 ' bookmark.
-                                b = CStr(OfficeObjects.SecondCacheObject(1, a))
+                                b = CStr(OfficeObjects.IndexTable(1, a))
                                 c = Replace(CStr(CallByName(CallByName(CallByName(CallByName(X.Application.ActiveSheet,
                                                                                              ResourceStrings.GetResourceString(-1402914185), CallType.Get),
                                                                                   ResourceStrings.GetResourceString(-1402914203), CallType.Get),

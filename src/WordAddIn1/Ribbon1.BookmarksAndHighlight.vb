@@ -51,7 +51,7 @@ Namespace WordAddIn1
             Dim Count As Integer
 
             ' A table with exactly one non-empty cell is treated as having no information entered.
-            If oWB.Application.WorksheetFunction.CountA(OfficeObjects.FirstCacheObject) = 1 Then
+            If oWB.Application.WorksheetFunction.CountA(OfficeObjects.IndexSheet) = 1 Then
                 MsgBox("没有输入信息表")
             Else
                 Dim ProgressBar1 As New progress1()
@@ -86,12 +86,12 @@ Namespace WordAddIn1
                     If UBound(Split(mybookmark.Name, "_")) >= 2 Then
                         xl_sheet = Split(mybookmark.Name, "_")(1)
                         exceltext = Split(mybookmark.Name, "_")(2)
-                        For k = 1 To OfficeObjects.FirstCacheObject.Columns.Count
-                            ' Row 1 of SecondCacheObject holds Like patterns for the sheet key,
+                        For k = 1 To OfficeObjects.IndexSheet.Columns.Count
+                            ' Row 1 of IndexTable holds Like patterns for the sheet key,
                             ' and row 2 holds the worksheet name for that column. The first
                             ' matching column wins.
-                            If xl_sheet Like OfficeObjects.SecondCacheObject(1, k) Then
-                                runsheet = OfficeObjects.SecondCacheObject(2, k)
+                            If xl_sheet Like OfficeObjects.IndexTable(1, k) Then
+                                runsheet = OfficeObjects.IndexTable(2, k)
                                 oWB.Sheets(runsheet).Range(exceltext).Font.Color = RGB(0, 0, 0) '恢复设计
                                 ' Only this last assignment stays in effect, so the matched cell
                                 ' ends with white text.

@@ -37,7 +37,7 @@ Partial Public Class Ribbon1
         End If
         ' A count of exactly 1 non-empty cell is taken to mean no patterns are set, so only the
         ' warning is shown and nothing is copied.
-        If (ExcelWkBk.Application.WorksheetFunction.CountA(OfficeObjects.FirstCacheObject)) = 1 Then
+        If (ExcelWkBk.Application.WorksheetFunction.CountA(OfficeObjects.IndexSheet)) = 1 Then
             MsgBox("Nothing Found in Worksheet Range D1 to G1, Please enter value.")
         Else
             ' Screen updating is off in both applications while cells are rewritten one by one.
@@ -93,11 +93,11 @@ Partial Public Class Ribbon1
                                     CellValue = CStr(CallByName(CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914551), CallType.Get), ResourceStrings.GetResourceString(-1402916962), CallType.Get))
                                     ' Patterns are tried in column order; the first match wins
                                     ' because every write leaves the loop with Exit For.
-                                    For h As Object = 1 To OfficeObjects.FirstCacheObject.Columns.Count
+                                    For h As Object = 1 To OfficeObjects.IndexSheet.Columns.Count
                                         ' Like uses VB wildcards (*, ?, #, [list]), with the
                                         ' pattern in row 2 and its label in row 1.
-                                        If CellValue Like OfficeObjects.SecondCacheObject(2, h) Then
-                                            text = CStr(OfficeObjects.SecondCacheObject(1, h))
+                                        If CellValue Like OfficeObjects.IndexTable(2, h) Then
+                                            text = CStr(OfficeObjects.IndexTable(1, h))
 
                                             ' Every "=" is removed, not only the leading one:
                                             ' "=A1=B1" becomes "A1B1".
@@ -182,9 +182,9 @@ Partial Public Class Ribbon1
                                 If CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula <> CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col - 1, Row + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula Then
 
                                     CellValue = CStr(CallByName(CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914551), CallType.Get), ResourceStrings.GetResourceString(-1402916962), CallType.Get))
-                                    For h As Object = 1 To OfficeObjects.FirstCacheObject.Columns.Count
-                                        If CellValue Like OfficeObjects.SecondCacheObject(2, h) Then
-                                            text = CStr(OfficeObjects.SecondCacheObject(1, h))
+                                    For h As Object = 1 To OfficeObjects.IndexSheet.Columns.Count
+                                        If CellValue Like OfficeObjects.IndexTable(2, h) Then
+                                            text = CStr(OfficeObjects.IndexTable(1, h))
 
                                             CellContent = Replace(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i).formula, "=", String.Empty)
 

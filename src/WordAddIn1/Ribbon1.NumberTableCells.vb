@@ -44,7 +44,7 @@ Partial Public Class Ribbon1
         End If
 
         ' A code list with only one non-empty cell is treated the same as a missing one.
-        If wdk.Application.WorksheetFunction.CountA(OfficeObjects.FirstCacheObject) = 1 Then
+        If wdk.Application.WorksheetFunction.CountA(OfficeObjects.IndexSheet) = 1 Then
             MsgBox("Code Sheet is missing.")
             Exit Sub
         End If
@@ -84,12 +84,12 @@ Partial Public Class Ribbon1
                             If CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value <> CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i - 1, j), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value Then
 
                                 CellCode = CStr(CallByName(CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914551), CallType.Get), ResourceStrings.GetResourceString(-1402916962), CallType.Get))
-                                For m = 1 To CallByName(OfficeObjects.FirstCacheObject, ResourceStrings.GetResourceString(-1402913239), CallType.Get).Count
+                                For m = 1 To CallByName(OfficeObjects.IndexSheet, ResourceStrings.GetResourceString(-1402913239), CallType.Get).Count
                                     ' The first code-list pattern that matches wins, because every
                                     ' branch below leaves the loop. ACode is cleared after each
                                     ' pattern that does not match.
-                                    If CellCode Like OfficeObjects.SecondCacheObject(2, m) Then
-                                        ACode = CStr(OfficeObjects.SecondCacheObject(1, m))
+                                    If CellCode Like OfficeObjects.IndexTable(2, m) Then
+                                        ACode = CStr(OfficeObjects.IndexTable(1, m))
                                         AdjCode1 = Replace(CStr(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount).Value), "-", String.Empty)
                                         ' When CheckBox3 is checked, a cell without this property
                                         ' ends the lookup without writing anything.
@@ -156,10 +156,10 @@ Partial Public Class Ribbon1
                             If CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value <> CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i - 1, j + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value Then
 
                                 CellCode = CStr(CallByName(CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914551), CallType.Get), ResourceStrings.GetResourceString(-1402916962), CallType.Get))
-                                For k = 1 To CallByName(OfficeObjects.FirstCacheObject, ResourceStrings.GetResourceString(-1402913316), CallType.Get).Count
+                                For k = 1 To CallByName(OfficeObjects.IndexSheet, ResourceStrings.GetResourceString(-1402913316), CallType.Get).Count
 
-                                    If CellCode Like OfficeObjects.SecondCacheObject(2, k) Then
-                                        ACode = CStr(OfficeObjects.SecondCacheObject(1, k))
+                                    If CellCode Like OfficeObjects.IndexTable(2, k) Then
+                                        ACode = CStr(OfficeObjects.IndexTable(1, k))
                                         AdjCode1 = Replace(CStr(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount).Value), "-", String.Empty)
 
                                         If Not CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914372), CallType.Get) Is Nothing Or CheckBox3.Checked = False Then

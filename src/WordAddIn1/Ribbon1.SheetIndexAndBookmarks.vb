@@ -49,8 +49,8 @@ Partial Public Class Ribbon1
             ' With the index already present, only the caches are rebuilt and no second sheet is
             ' added.
             If exit_flag = 1 Then
-                OfficeObjects.FirstCacheObject = CallByName(wbb.Sheets(ResourceStrings.GetResourceString(-1402914338)), ResourceStrings.GetResourceString(-1402914349), CallType.Get, ResourceStrings.GetResourceString(-1402913286))
-                OfficeObjects.SecondCacheObject = CallByName(wbb.Application, ResourceStrings.GetResourceString(-1402913299), CallType.Get, OfficeObjects.FirstCacheObject)
+                OfficeObjects.IndexSheet = CallByName(wbb.Sheets(ResourceStrings.GetResourceString(-1402914338)), ResourceStrings.GetResourceString(-1402914349), CallType.Get, ResourceStrings.GetResourceString(-1402913286))
+                OfficeObjects.IndexTable = CallByName(wbb.Application, ResourceStrings.GetResourceString(-1402913299), CallType.Get, OfficeObjects.IndexSheet)
                 MsgBox(ResourceStrings.GetResourceString(-1402914324))
                 Exit Sub
 
@@ -70,8 +70,8 @@ Partial Public Class Ribbon1
                 CallByName(CallByName(wbb.Sheets(ResourceStrings.GetResourceString(-1402914338)), ResourceStrings.GetResourceString(-1402914283), CallType.Get, i, 2), ResourceStrings.GetResourceString(-1402914372), CallType.Let, CallByName(wbb.Sheets(i), ResourceStrings.GetResourceString(-1402916962), CallType.Get))
                 CallByName(CallByName(wbb.Sheets(ResourceStrings.GetResourceString(-1402914338)), ResourceStrings.GetResourceString(-1402914283), CallType.Get, i, 1), ResourceStrings.GetResourceString(-1402914372), CallType.Let, Mid(CStr(CallByName(CallByName(wbb.Sheets(ResourceStrings.GetResourceString(-1402914338)), ResourceStrings.GetResourceString(-1402914283), CallType.Get, 1, 26 + i), ResourceStrings.GetResourceString(-1402920793), CallType.Get)), 2, 2))
             Next
-            OfficeObjects.FirstCacheObject = CallByName(wbb.Sheets(ResourceStrings.GetResourceString(-1402914338)), ResourceStrings.GetResourceString(-1402914349), CallType.Get, ResourceStrings.GetResourceString(-1402913286))
-            OfficeObjects.SecondCacheObject = CallByName(wbb.Application, ResourceStrings.GetResourceString(-1402913312), CallType.Get, OfficeObjects.FirstCacheObject)
+            OfficeObjects.IndexSheet = CallByName(wbb.Sheets(ResourceStrings.GetResourceString(-1402914338)), ResourceStrings.GetResourceString(-1402914349), CallType.Get, ResourceStrings.GetResourceString(-1402913286))
+            OfficeObjects.IndexTable = CallByName(wbb.Application, ResourceStrings.GetResourceString(-1402913312), CallType.Get, OfficeObjects.IndexSheet)
             MsgBox(ResourceStrings.GetResourceString(-1402914324))
 
         End If
@@ -123,8 +123,8 @@ Partial Public Class Ribbon1
         Dim mysheet As String
         mysheet = String.Empty
 
-        ' One non-empty cell in the first cache ends the run.
-        If wbb.Application.WorksheetFunction.CountA(OfficeObjects.FirstCacheObject) = 1 Then
+        ' One non-empty cell in the index sheet ends the run.
+        If wbb.Application.WorksheetFunction.CountA(OfficeObjects.IndexSheet) = 1 Then
             MsgBox(ResourceStrings.GetResourceString(-1402914393))
             Exit Sub
 
@@ -155,11 +155,11 @@ Partial Public Class Ribbon1
                 ' P0, P1 and P2, lianjian is P1 and pinming is P2.
                 lianjian = Split(CallByName(bm, ResourceStrings.GetResourceString(-1402916962), CallType.Get), ResourceStrings.GetResourceString(-1402914652))(1)
                 pinming = Split(CallByName(bm, ResourceStrings.GetResourceString(-1402916962), CallType.Get), ResourceStrings.GetResourceString(-1402914652))(2)
-                For iotext = 1 To CallByName(CallByName(OfficeObjects.FirstCacheObject, ResourceStrings.GetResourceString(-1402913473), CallType.Get), ResourceStrings.GetResourceString(-1402914445), CallType.Get)
-                    ' Row 1 of the second cache holds Like patterns and row 2 holds sheet names.
+                For iotext = 1 To CallByName(CallByName(OfficeObjects.IndexSheet, ResourceStrings.GetResourceString(-1402913473), CallType.Get), ResourceStrings.GetResourceString(-1402914445), CallType.Get)
+                    ' Row 1 of the index table holds Like patterns and row 2 holds sheet names.
                     ' The first pattern that matches wins.
-                    If lianjian Like OfficeObjects.SecondCacheObject(1, iotext) Then
-                        mysheet = OfficeObjects.SecondCacheObject(2, iotext)
+                    If lianjian Like OfficeObjects.IndexTable(1, iotext) Then
+                        mysheet = OfficeObjects.IndexTable(2, iotext)
                         kk.SubItems.Add(Trim(Replace(CallByName(CallByName(wbb.Sheets(mysheet), ResourceStrings.GetResourceString(-1402914349), CallType.Get, pinming), ResourceStrings.GetResourceString(-1402914627), CallType.Get), ResourceStrings.GetResourceString(-1402914732), String.Empty)))
 
 

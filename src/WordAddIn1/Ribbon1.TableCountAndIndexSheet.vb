@@ -86,10 +86,10 @@ Partial Public Class Ribbon1
                 End If
             Next
             If aa = 1 Then
-                OfficeObjects.FirstCacheObject = xlsBook.Sheets("扫荡数据")  ''获取打开文件的工作表
+                OfficeObjects.IndexSheet = xlsBook.Sheets("扫荡数据")  ''获取打开文件的工作表
                 ' The workbook must contain a macro named getline; its result is cached for later
                 ' use.
-                OfficeObjects.SecondCacheObject = xlsBook.Application.Run("getline", OfficeObjects.FirstCacheObject)
+                OfficeObjects.IndexTable = xlsBook.Application.Run("getline", OfficeObjects.IndexSheet)
                 MsgBox("已获取扫荡数据表坐标")
             Else
                 i = MsgBox("该文件尚未创建扫荡数据表，是否创建？", MsgBoxStyle.OkCancel)
@@ -106,8 +106,8 @@ Partial Public Class Ribbon1
                         xlsBook.Sheets("扫荡数据").Cells(i, 2).value = i
                         xlsBook.Sheets("扫荡数据").Cells(i, 1).value = Mid(xlsBook.Sheets("扫荡数据").Cells(1, 26 + i).Formula, 2, 2)
                     Next
-                    OfficeObjects.FirstCacheObject = xlsBook.Sheets("扫荡数据")  ''获取打开文件的工作表
-                    OfficeObjects.SecondCacheObject = xlsBook.Application.Run("getline", OfficeObjects.FirstCacheObject)
+                    OfficeObjects.IndexSheet = xlsBook.Sheets("扫荡数据")  ''获取打开文件的工作表
+                    OfficeObjects.IndexTable = xlsBook.Application.Run("getline", OfficeObjects.IndexSheet)
                     MsgBox("已获取扫荡数据表坐标")
                 End If
             End If

@@ -37,9 +37,9 @@ Public Class excelchange
             MsgBox("There is no active Excel file ")
             Return
         End If
-        ' The run stops only when exactly one cell of FirstCacheObject is non-blank; zero or
+        ' The run stops only when exactly one cell of IndexSheet is non-blank; zero or
         ' several non-blank cells let it continue.
-        Dim xpoints As Double = Workbook.Application.WorksheetFunction.CountA(OfficeObjects.FirstCacheObject)
+        Dim xpoints As Double = Workbook.Application.WorksheetFunction.CountA(OfficeObjects.IndexSheet)
         If xpoints = 1 Then
             MsgBox("Point X is missing")
             Return
@@ -48,12 +48,12 @@ Public Class excelchange
         Dim product As String = CStr(c.Parent.name)
         Dim nowvalue As String
         Dim nowrange As String
-        ' Row 2 of SecondCacheObject is used as a Like pattern for the sheet name, and row 1 holds
-        ' the value shown as the criterion. The loop is bounded by FirstCacheObject's column
-        ' count, so both caches must be at least that wide.
-        For lastrow As Object = 1 To OfficeObjects.FirstCacheObject.Columns.Count Step 1
-            If product Like OfficeObjects.SecondCacheObject(2, lastrow) Then
-                nowvalue = CStr(OfficeObjects.SecondCacheObject(1, lastrow))
+        ' Row 2 of IndexTable is used as a Like pattern for the sheet name, and row 1 holds
+        ' the value shown as the criterion. The loop is bounded by IndexSheet's column
+        ' count, so the index table must be at least that wide.
+        For lastrow As Object = 1 To OfficeObjects.IndexSheet.Columns.Count Step 1
+            If product Like OfficeObjects.IndexTable(2, lastrow) Then
+                nowvalue = CStr(OfficeObjects.IndexTable(1, lastrow))
                 CriteriaLabel.Text = nowvalue
                 Exit For
             Else
