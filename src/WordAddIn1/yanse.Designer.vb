@@ -36,8 +36,8 @@ Partial Class yanse
         Me.MoveUpButton = New System.Windows.Forms.Button()
         Me.MoveDownButton = New System.Windows.Forms.Button()
         Me.DeleteButton = New System.Windows.Forms.Button()
-        Me.ReloadButton = New System.Windows.Forms.Button()
         Me.SaveButton = New System.Windows.Forms.Button()
+        Me.ResetButton = New System.Windows.Forms.Button()
         Me.WhiteSwatch = New System.Windows.Forms.Label()
         Me.RedSwatch = New System.Windows.Forms.Label()
         Me.SwatchGroup = New System.Windows.Forms.GroupBox()
@@ -132,23 +132,23 @@ Partial Class yanse
         Me.DeleteButton.Text = "删除区域"
         Me.DeleteButton.UseVisualStyleBackColor = True
         '
-        'ReloadButton
-        '
-        Me.ReloadButton.Location = New System.Drawing.Point(250, 380)
-        Me.ReloadButton.Name = "btnSave"
-        Me.ReloadButton.Size = New System.Drawing.Size(75, 23)
-        Me.ReloadButton.TabIndex = 9
-        Me.ReloadButton.Text = "保存设置"
-        Me.ReloadButton.UseVisualStyleBackColor = True
-        '
         'SaveButton
         '
-        Me.SaveButton.Location = New System.Drawing.Point(87, 380)
-        Me.SaveButton.Name = "btnReset"
+        Me.SaveButton.Location = New System.Drawing.Point(250, 380)
+        Me.SaveButton.Name = "btnSave"
         Me.SaveButton.Size = New System.Drawing.Size(75, 23)
-        Me.SaveButton.TabIndex = 10
-        Me.SaveButton.Text = "恢复默认"
+        Me.SaveButton.TabIndex = 9
+        Me.SaveButton.Text = "保存设置"
         Me.SaveButton.UseVisualStyleBackColor = True
+        '
+        'ResetButton
+        '
+        Me.ResetButton.Location = New System.Drawing.Point(87, 380)
+        Me.ResetButton.Name = "btnReset"
+        Me.ResetButton.Size = New System.Drawing.Size(75, 23)
+        Me.ResetButton.TabIndex = 10
+        Me.ResetButton.Text = "恢复默认"
+        Me.ResetButton.UseVisualStyleBackColor = True
         '
         'WhiteSwatch
         '
@@ -241,8 +241,8 @@ Partial Class yanse
         Me.ClientSize = New System.Drawing.Size(799, 450)
         Me.Controls.Add(Me.ColorCheck)
         Me.Controls.Add(Me.OptionsGroup)
+        Me.Controls.Add(Me.ResetButton)
         Me.Controls.Add(Me.SaveButton)
-        Me.Controls.Add(Me.ReloadButton)
         Me.Controls.Add(Me.DeleteButton)
         Me.Controls.Add(Me.MoveDownButton)
         Me.Controls.Add(Me.MoveUpButton)
@@ -269,8 +269,8 @@ Partial Class yanse
     Friend WithEvents MoveUpButton As System.Windows.Forms.Button
     Friend WithEvents MoveDownButton As System.Windows.Forms.Button
     Friend WithEvents DeleteButton As System.Windows.Forms.Button
-    Friend WithEvents ReloadButton As System.Windows.Forms.Button
     Friend WithEvents SaveButton As System.Windows.Forms.Button
+    Friend WithEvents ResetButton As System.Windows.Forms.Button
     Friend WithEvents WhiteSwatch As System.Windows.Forms.Label
     Friend WithEvents RedSwatch As System.Windows.Forms.Label
     Friend WithEvents SwatchGroup As System.Windows.Forms.GroupBox

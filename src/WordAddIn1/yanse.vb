@@ -206,7 +206,7 @@ Public Class yanse
     End Sub
 
     '恢复默认
-    Private Sub btnReset_Click(sender As System.Object, e As System.EventArgs) Handles SaveButton.Click
+    Private Sub btnReset_Click(sender As System.Object, e As System.EventArgs) Handles ResetButton.Click
         Dim colorDialog1 As New ColorDialog
 
         RegionList.Items.Clear()
@@ -243,7 +243,7 @@ Public Class yanse
         End If
         MsgBox("恢复默认设置成功")
     End Sub
-    Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles ReloadButton.Click
+    Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles SaveButton.Click
         '保存选项事件
         Dim cols(RegionList.Items.Count - 1)() As String
         Dim j As Integer
