@@ -24,13 +24,13 @@ Partial Class ListingForm
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Me.ResultsView = New System.Windows.Forms.ListView()
-        Me.FirstButton = New System.Windows.Forms.Button()
-        Me.SecondButton = New System.Windows.Forms.Button()
-        Me.ThirdButton = New System.Windows.Forms.Button()
-        Me.FourthButton = New System.Windows.Forms.Button()
-        Me.FifthButton = New System.Windows.Forms.Button()
-        Me.SixthButton = New System.Windows.Forms.Button()
-        Me.SeventhButton = New System.Windows.Forms.Button()
+        Me.AddButton = New System.Windows.Forms.Button()
+        Me.DeleteButton = New System.Windows.Forms.Button()
+        Me.ModifyButton = New System.Windows.Forms.Button()
+        Me.PreviousButton = New System.Windows.Forms.Button()
+        Me.NextButton = New System.Windows.Forms.Button()
+        Me.SaveAndExitButton = New System.Windows.Forms.Button()
+        Me.CancelAndExitButton = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         'ResultsView
@@ -45,68 +45,68 @@ Partial Class ListingForm
         Me.ResultsView.TabIndex = 0
         Me.ResultsView.UseCompatibleStateImageBehavior = False
         '
-        'FirstButton
+        'AddButton
         '
-        Me.FirstButton.Location = New System.Drawing.Point(622, 74)
-        Me.FirstButton.Name = "Button_Add"
-        Me.FirstButton.Size = New System.Drawing.Size(123, 40)
-        Me.FirstButton.TabIndex = 1
-        Me.FirstButton.Text = "添加数据"
-        Me.FirstButton.UseVisualStyleBackColor = True
+        Me.AddButton.Location = New System.Drawing.Point(622, 74)
+        Me.AddButton.Name = "Button_Add"
+        Me.AddButton.Size = New System.Drawing.Size(123, 40)
+        Me.AddButton.TabIndex = 1
+        Me.AddButton.Text = "添加数据"
+        Me.AddButton.UseVisualStyleBackColor = True
         '
-        'SecondButton
+        'DeleteButton
         '
-        Me.SecondButton.Location = New System.Drawing.Point(622, 129)
-        Me.SecondButton.Name = "Button_Delete"
-        Me.SecondButton.Size = New System.Drawing.Size(123, 40)
-        Me.SecondButton.TabIndex = 2
-        Me.SecondButton.Text = "删除数据"
-        Me.SecondButton.UseVisualStyleBackColor = True
+        Me.DeleteButton.Location = New System.Drawing.Point(622, 129)
+        Me.DeleteButton.Name = "Button_Delete"
+        Me.DeleteButton.Size = New System.Drawing.Size(123, 40)
+        Me.DeleteButton.TabIndex = 2
+        Me.DeleteButton.Text = "删除数据"
+        Me.DeleteButton.UseVisualStyleBackColor = True
         '
-        'ThirdButton
+        'ModifyButton
         '
-        Me.ThirdButton.Location = New System.Drawing.Point(622, 315)
-        Me.ThirdButton.Name = "button_modify"
-        Me.ThirdButton.Size = New System.Drawing.Size(123, 40)
-        Me.ThirdButton.TabIndex = 3
-        Me.ThirdButton.Text = "修改数据"
-        Me.ThirdButton.UseVisualStyleBackColor = True
+        Me.ModifyButton.Location = New System.Drawing.Point(622, 315)
+        Me.ModifyButton.Name = "button_modify"
+        Me.ModifyButton.Size = New System.Drawing.Size(123, 40)
+        Me.ModifyButton.TabIndex = 3
+        Me.ModifyButton.Text = "修改数据"
+        Me.ModifyButton.UseVisualStyleBackColor = True
         '
-        'FourthButton
+        'PreviousButton
         '
-        Me.FourthButton.Location = New System.Drawing.Point(622, 225)
-        Me.FourthButton.Name = "Button_Last"
-        Me.FourthButton.Size = New System.Drawing.Size(123, 40)
-        Me.FourthButton.TabIndex = 4
-        Me.FourthButton.Text = "上一条记录"
-        Me.FourthButton.UseVisualStyleBackColor = True
+        Me.PreviousButton.Location = New System.Drawing.Point(622, 225)
+        Me.PreviousButton.Name = "Button_Last"
+        Me.PreviousButton.Size = New System.Drawing.Size(123, 40)
+        Me.PreviousButton.TabIndex = 4
+        Me.PreviousButton.Text = "上一条记录"
+        Me.PreviousButton.UseVisualStyleBackColor = True
         '
-        'FifthButton
+        'NextButton
         '
-        Me.FifthButton.Location = New System.Drawing.Point(622, 468)
-        Me.FifthButton.Name = "Button_Next"
-        Me.FifthButton.Size = New System.Drawing.Size(123, 40)
-        Me.FifthButton.TabIndex = 5
-        Me.FifthButton.Text = "下一条记录"
-        Me.FifthButton.UseVisualStyleBackColor = True
+        Me.NextButton.Location = New System.Drawing.Point(622, 468)
+        Me.NextButton.Name = "Button_Next"
+        Me.NextButton.Size = New System.Drawing.Size(123, 40)
+        Me.NextButton.TabIndex = 5
+        Me.NextButton.Text = "下一条记录"
+        Me.NextButton.UseVisualStyleBackColor = True
         '
-        'SixthButton
+        'SaveAndExitButton
         '
-        Me.SixthButton.Location = New System.Drawing.Point(622, 523)
-        Me.SixthButton.Name = "Button_Save"
-        Me.SixthButton.Size = New System.Drawing.Size(123, 40)
-        Me.SixthButton.TabIndex = 6
-        Me.SixthButton.Text = "保存并退出"
-        Me.SixthButton.UseVisualStyleBackColor = True
+        Me.SaveAndExitButton.Location = New System.Drawing.Point(622, 523)
+        Me.SaveAndExitButton.Name = "Button_Save"
+        Me.SaveAndExitButton.Size = New System.Drawing.Size(123, 40)
+        Me.SaveAndExitButton.TabIndex = 6
+        Me.SaveAndExitButton.Text = "保存并退出"
+        Me.SaveAndExitButton.UseVisualStyleBackColor = True
         '
-        'SeventhButton
+        'CancelAndExitButton
         '
-        Me.SeventhButton.Location = New System.Drawing.Point(622, 369)
-        Me.SeventhButton.Name = "Button_Cencel"
-        Me.SeventhButton.Size = New System.Drawing.Size(123, 40)
-        Me.SeventhButton.TabIndex = 7
-        Me.SeventhButton.Text = "取消并退出"
-        Me.SeventhButton.UseVisualStyleBackColor = True
+        Me.CancelAndExitButton.Location = New System.Drawing.Point(622, 369)
+        Me.CancelAndExitButton.Name = "Button_Cencel"
+        Me.CancelAndExitButton.Size = New System.Drawing.Size(123, 40)
+        Me.CancelAndExitButton.TabIndex = 7
+        Me.CancelAndExitButton.Text = "取消并退出"
+        Me.CancelAndExitButton.UseVisualStyleBackColor = True
         '
         'ListingForm
         '
@@ -114,13 +114,13 @@ Partial Class ListingForm
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(800, 653)
-        Me.Controls.Add(Me.SeventhButton)
-        Me.Controls.Add(Me.SixthButton)
-        Me.Controls.Add(Me.FifthButton)
-        Me.Controls.Add(Me.FourthButton)
-        Me.Controls.Add(Me.ThirdButton)
-        Me.Controls.Add(Me.SecondButton)
-        Me.Controls.Add(Me.FirstButton)
+        Me.Controls.Add(Me.CancelAndExitButton)
+        Me.Controls.Add(Me.SaveAndExitButton)
+        Me.Controls.Add(Me.NextButton)
+        Me.Controls.Add(Me.PreviousButton)
+        Me.Controls.Add(Me.ModifyButton)
+        Me.Controls.Add(Me.DeleteButton)
+        Me.Controls.Add(Me.AddButton)
         Me.Controls.Add(Me.ResultsView)
         Me.Name = "danzhi"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
@@ -130,12 +130,12 @@ Partial Class ListingForm
     End Sub
 
     Friend WithEvents ResultsView As ListView
-    Friend WithEvents FirstButton As Button
-    Friend WithEvents SecondButton As Button
-    Friend WithEvents ThirdButton As Button
-    Friend WithEvents FourthButton As Button
-    Friend WithEvents FifthButton As Button
-    Friend WithEvents SixthButton As Button
-    Friend WithEvents SeventhButton As Button
+    Friend WithEvents AddButton As Button
+    Friend WithEvents DeleteButton As Button
+    Friend WithEvents ModifyButton As Button
+    Friend WithEvents PreviousButton As Button
+    Friend WithEvents NextButton As Button
+    Friend WithEvents SaveAndExitButton As Button
+    Friend WithEvents CancelAndExitButton As Button
 End Class
 End Namespace

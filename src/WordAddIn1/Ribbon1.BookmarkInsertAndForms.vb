@@ -162,7 +162,7 @@ Partial Public Class Ribbon1
         yansefrome.TopMost = True
     End Sub
 
-    Private Sub ToggleRegistrationState(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles CheckBox1.Click
+    Private Sub ReportHighlightSetting(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles CheckBox1.Click
         ' And evaluates both operands. A filled d1 is only reported. An empty d1 is seeded
         ' together with d2 first.
         If CheckBox1.Checked = True And My.Settings.d1 <> String.Empty Then
@@ -177,7 +177,7 @@ Partial Public Class Ribbon1
 
     End Sub
 
-    Private Sub OpenSecondaryForm(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonSixteen.Click
+    Private Sub OpenColorSettingsForm(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonSixteen.Click
         Dim baol As New ColorSettingsForm
         baol.Show()
         baol.TopMost = True
@@ -185,7 +185,7 @@ Partial Public Class Ribbon1
 
 
 
-    Private Sub OpenMessagingForm(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonNineteen.Click
+    Private Sub OpenWeChatWindow(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonNineteen.Click
         ' Each click opens another window, which is set topmost after it is shown.
         Dim wx As New 微信
         wx.Show()
