@@ -9,16 +9,14 @@ Partial Public Class Ribbon1
     ''' Shows one message box per selected paragraph, so a large selection means many clicks.
     ''' </summary>
     Private Sub ReportParagraphType(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles ButtonFourteen.Click
-        Dim titleBar As Microsoft.Office.Interop.Word.Application = Globals.ThisAddIn.Application
+        Dim application As Microsoft.Office.Interop.Word.Application = Globals.ThisAddIn.Application
         Dim para As Object
-        Dim myvar As Boolean
 
-        For Each para In titleBar.Selection.Paragraphs
+        For Each para In application.Selection.Paragraphs
 
-            myvar = True
             ' Select Case True: each Case compares its condition to True and the first one that
             ' holds runs.
-            Select Case myvar
+            Select Case True
 
                 Case para.Format.OutlineLevel = 7
 
