@@ -8,8 +8,8 @@ Partial Public Class Ribbon1
 
     Private Sub FillTableFromExcel(ByVal sender As Object, ByVal e As RibbonControlEventArgs) Handles ButtonThree.Click
         ' Any failing call is skipped and execution goes on with the next statement, so later
-        ' steps see whatever values earlier steps left, and the screen updating at 189 is still
-        ' restored.
+        ' steps see whatever values earlier steps left, and the screen updating at the end is
+        ' still restored.
         On Error Resume Next
 
         Dim WdApp As Word.Application = Globals.ThisAddIn.Application
@@ -17,7 +17,7 @@ Partial Public Class Ribbon1
         Dim ExcelApp As Excel.Application
         Dim ExcelWkBk As Excel.Workbook
         Dim NumberOfColumns, NumberOfRows As Integer
-        Dim Col, Row As Integer
+        Dim Row, Col As Integer
         Dim text As String
         Dim CellValue As String
         Dim CellContent As String
@@ -72,9 +72,9 @@ Partial Public Class Ribbon1
                 ' A cursor in the outer table itself, beside nested tables, fills the outer table.
                 If WdApp.ActiveDocument.Tables(WordTableIndex).Tables.Count = 0 OrElse WdApp.Selection.Tables(1).NestingLevel = 1 Then
 
-                    ' The cursor cell's row and column are the anchor: Word cell (Col + WordRow -
-                    ' 1, Row + WordColm - 1), so with the cursor at row 2, column 3, Col = 1 and
-                    ' Row = 1 land in cell (2, 3).
+                    ' The cursor cell's row and column are the anchor: Word cell (Row + WordRow -
+                    ' 1, Col + WordColm - 1), so with the cursor at row 2, column 3, Row = 1 and
+                    ' Col = 1 land in cell (2, 3).
                     WordRow = WdApp.Selection.Range.Information(Word.WdInformation.wdEndOfRangeRowNumber)
 
                     WordColm = WdApp.Selection.Range.Information(Word.WdInformation.wdEndOfRangeColumnNumber)
@@ -82,15 +82,15 @@ Partial Public Class Ribbon1
                     NumberOfColumns = ExcelWkBk.Application.Selection.Columns.Count
                     NumberOfRows = ExcelWkBk.Application.Selection.Rows.Count
 
-                    For Col = 1 To NumberOfRows
-                        For Row = 1 To NumberOfColumns
+                    For Row = 1 To NumberOfRows
+                        For Col = 1 To NumberOfColumns
 
-                            If Row <= NumberOfColumns - i Then
+                            If Col <= NumberOfColumns - i Then
                                 ' A cell whose formula equals the one in the preceding row is
                                 ' skipped, so a repeated formula is written once.
-                                If CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula <> CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col - 1, Row), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula Then
+                                If CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Row, Col), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula <> CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Row - 1, Col), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula Then
 
-                                    CellValue = CStr(CallByName(CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914551), CallType.Get), ResourceStrings.GetResourceString(-1402916962), CallType.Get))
+                                    CellValue = CStr(CallByName(CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Row, Col + i), ResourceStrings.GetResourceString(-1402914551), CallType.Get), ResourceStrings.GetResourceString(-1402916962), CallType.Get))
                                     ' Patterns are tried in column order; the first match wins
                                     ' because every write leaves the loop with Exit For.
                                     For h As Object = 1 To OfficeObjects.IndexSheet.Columns.Count
@@ -101,21 +101,21 @@ Partial Public Class Ribbon1
 
                                             ' Every "=" is removed, not only the leading one:
                                             ' "=A1=B1" becomes "A1B1".
-                                            CellContent = Replace(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i).formula, "=", String.Empty)
+                                            CellContent = Replace(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Row, Col + i).formula, "=", String.Empty)
 
                                             ' When this property is Nothing the pattern loop ends
                                             ' with nothing written to the Word cell.
-                                            If CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914372), CallType.Get) Is Nothing = False Then
+                                            If CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Row, Col + i), ResourceStrings.GetResourceString(-1402914372), CallType.Get) Is Nothing = False Then
 
                                                 ' A default highlight index of 0 turns off the
                                                 ' retyping path, so such cells are always
                                                 ' overwritten.
-                                                If WdApp.ActiveDocument.Tables(WordTableIndex).Cell(Col + WordRow - 1, Row + WordColm - 1).Range.HighlightColorIndex = WdApp.Options.DefaultHighlightColorIndex And WdApp.Options.DefaultHighlightColorIndex <> 0 Then
+                                                If WdApp.ActiveDocument.Tables(WordTableIndex).Cell(Row + WordRow - 1, Col + WordColm - 1).Range.HighlightColorIndex = WdApp.Options.DefaultHighlightColorIndex And WdApp.Options.DefaultHighlightColorIndex <> 0 Then
                                                     ' A cell's Range.Text ends with the two-character
                                                     ' end-of-cell marker, so the loop stops at 2 and
                                                     ' keeps it; "abc" gives length 5 and 3 deletions.
-                                                    length = Len(WdApp.ActiveDocument.Tables(WordTableIndex).Cell(Col + WordRow - 1, Row + WordColm - 1).Range.Text)
-                                                    WdApp.ActiveDocument.Tables(WordTableIndex).Cell(Col + WordRow - 1, Row + WordColm - 1).Range.Select()
+                                                    length = Len(WdApp.ActiveDocument.Tables(WordTableIndex).Cell(Row + WordRow - 1, Col + WordColm - 1).Range.Text)
+                                                    WdApp.ActiveDocument.Tables(WordTableIndex).Cell(Row + WordRow - 1, Col + WordColm - 1).Range.Select()
                                                     ' Collapse(1) puts the cursor at the cell start;
                                                     ' each pass steps over one character and deletes it
                                                     ' by typing.
@@ -127,7 +127,7 @@ Partial Public Class Ribbon1
                                                         length = length - 1
                                                     Loop
 
-                                                    WdApp.ActiveDocument.Tables(WordTableIndex).Cell(Col + WordRow - 1, Row + WordColm - 1).Range.Select()
+                                                    WdApp.ActiveDocument.Tables(WordTableIndex).Cell(Row + WordRow - 1, Col + WordColm - 1).Range.Select()
                                                     WdApp.Selection.Collapse(1)
 
                                                     WdApp.Selection.TypeText(Chr(60) & text & Chr(62) & CellContent & ResourceStrings.GetResourceString(-1402914599)) 'Chr(60) is "<" (means the left point), Chr(62) is ">" (means the right point)
@@ -135,7 +135,7 @@ Partial Public Class Ribbon1
                                                 Else
                                                     ' Assigning Range.Text replaces the whole cell
                                                     ' content instead of typing into it.
-                                                    WdApp.ActiveDocument.Tables(WordTableIndex).Cell(Col + WordRow - 1, Row + WordColm - 1).Range.Text = Chr(60) & text & Chr(62) & CellContent & ResourceStrings.GetResourceString(-1402914599)
+                                                    WdApp.ActiveDocument.Tables(WordTableIndex).Cell(Row + WordRow - 1, Col + WordColm - 1).Range.Text = Chr(60) & text & Chr(62) & CellContent & ResourceStrings.GetResourceString(-1402914599)
                                                     Exit For
                                                 End If
                                             Else
@@ -151,11 +151,11 @@ Partial Public Class Ribbon1
                             End If
 
 
-                        Next Row
+                        Next Col
                         ' The run counter starts again for each row.
                         i = 0
 
-                    Next Col
+                    Next Row
 
                     ' 0805 for table in table 
                 Else
@@ -175,24 +175,24 @@ Partial Public Class Ribbon1
                     NumberOfRows = ExcelWkBk.Application.Selection.Rows.Count
 
 
-                    For Col = 1 To NumberOfRows
-                        For Row = 1 To NumberOfColumns
+                    For Row = 1 To NumberOfRows
+                        For Col = 1 To NumberOfColumns
 
-                            If Row <= NumberOfColumns - i Then
-                                If CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula <> CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col - 1, Row + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula Then
+                            If Col <= NumberOfColumns - i Then
+                                If CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Row, Col + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula <> CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Row - 1, Col + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula Then
 
-                                    CellValue = CStr(CallByName(CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914551), CallType.Get), ResourceStrings.GetResourceString(-1402916962), CallType.Get))
+                                    CellValue = CStr(CallByName(CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Row, Col + i), ResourceStrings.GetResourceString(-1402914551), CallType.Get), ResourceStrings.GetResourceString(-1402916962), CallType.Get))
                                     For h As Object = 1 To OfficeObjects.IndexSheet.Columns.Count
                                         If CellValue Like OfficeObjects.IndexTable(2, h) Then
                                             text = CStr(OfficeObjects.IndexTable(1, h))
 
-                                            CellContent = Replace(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i).formula, "=", String.Empty)
+                                            CellContent = Replace(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Row, Col + i).formula, "=", String.Empty)
 
-                                            If CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914372), CallType.Get) Is Nothing = False Then
+                                            If CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Row, Col + i), ResourceStrings.GetResourceString(-1402914372), CallType.Get) Is Nothing = False Then
 
-                                                If WdApp.ActiveDocument.Tables(WordTableIndex).Tables(WdApp.Selection.Tables(1).ID).Cell(Col + WordRow - 1, Row + WordColm - 1).Range.HighlightColorIndex = WdApp.Options.DefaultHighlightColorIndex And WdApp.Options.DefaultHighlightColorIndex <> 0 Then
-                                                    length = Len(WdApp.ActiveDocument.Tables(WordTableIndex).Tables(WdApp.Selection.Tables(1).ID).Cell(Col + WordRow - 1, Row + WordColm - 1).Range.Text)
-                                                    WdApp.ActiveDocument.Tables(WordTableIndex).Tables(WdApp.Selection.Tables(1).ID).Cell(Col + WordRow - 1, Row + WordColm - 1).Range.Select()
+                                                If WdApp.ActiveDocument.Tables(WordTableIndex).Tables(WdApp.Selection.Tables(1).ID).Cell(Row + WordRow - 1, Col + WordColm - 1).Range.HighlightColorIndex = WdApp.Options.DefaultHighlightColorIndex And WdApp.Options.DefaultHighlightColorIndex <> 0 Then
+                                                    length = Len(WdApp.ActiveDocument.Tables(WordTableIndex).Tables(WdApp.Selection.Tables(1).ID).Cell(Row + WordRow - 1, Col + WordColm - 1).Range.Text)
+                                                    WdApp.ActiveDocument.Tables(WordTableIndex).Tables(WdApp.Selection.Tables(1).ID).Cell(Row + WordRow - 1, Col + WordColm - 1).Range.Select()
                                                     WdApp.Selection.Collapse(1)
                                                     Do While length > 2
                                                         WdApp.Selection.MoveRight(Word.WdUnits.wdCharacter, 1)
@@ -200,13 +200,13 @@ Partial Public Class Ribbon1
                                                         length = length - 1
                                                     Loop
 
-                                                    WdApp.ActiveDocument.Tables(WordTableIndex).Tables(WdApp.Selection.Tables(1).ID).Cell(Col + WordRow - 1, Row + WordColm - 1).Range.Select()
+                                                    WdApp.ActiveDocument.Tables(WordTableIndex).Tables(WdApp.Selection.Tables(1).ID).Cell(Row + WordRow - 1, Col + WordColm - 1).Range.Select()
                                                     WdApp.Selection.Collapse(1)
 
                                                     WdApp.Selection.TypeText(Chr(60) & text & Chr(62) & CellContent & ResourceStrings.GetResourceString(-1402914599)) 'Chr(60) is "<" (means the left point), Chr(62) is ">" (means the right point)
                                                     Exit For
                                                 Else
-                                                    WdApp.ActiveDocument.Tables(WordTableIndex).Tables(WdApp.Selection.Tables(1).ID).Cell(Col + WordRow - 1, Row + WordColm - 1).Range.Text = Chr(60) & text & Chr(62) & CellContent & ResourceStrings.GetResourceString(-1402914599)
+                                                    WdApp.ActiveDocument.Tables(WordTableIndex).Tables(WdApp.Selection.Tables(1).ID).Cell(Row + WordRow - 1, Col + WordColm - 1).Range.Text = Chr(60) & text & Chr(62) & CellContent & ResourceStrings.GetResourceString(-1402914599)
                                                     Exit For
                                                 End If
                                             Else
@@ -220,18 +220,18 @@ Partial Public Class Ribbon1
                             End If
 
                             ' Counts how many following cells repeat this formula; with three
-                            ' equal formulas in a row i reaches 2, and 138 shortens the remaining
-                            ' range by that much.
-                            Do While Row + i < NumberOfColumns AndAlso CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula = CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Col, Row + 1 + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula
+                            ' equal formulas in a row i reaches 2, and the column test above
+                            ' shortens the remaining range by that much.
+                            Do While Col + i < NumberOfColumns AndAlso CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Row, Col + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula = CallByName(CallByName(CallByName(ExcelWkBk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(Row, Col + 1 + i), ResourceStrings.GetResourceString(-1402914535), CallType.Get).formula
                                 i = i + 1
                             Loop
 
-                        Next Row
+                        Next Col
                         ' The run counter carries across the columns of a row and is cleared only
                         ' here.
                         i = 0
 
-                    Next Col
+                    Next Row
                 End If
             End If
             WdApp.Application.ScreenUpdating = True
