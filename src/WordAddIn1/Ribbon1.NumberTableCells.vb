@@ -12,7 +12,7 @@ Partial Public Class Ribbon1
 
         Dim app As word.Application
         Dim wdk As excel.Workbook
-        Dim [lib] As Integer
+        Dim RowCount As Integer
         Dim odst As Integer
         Dim RowM As Integer
         Dim Col As Integer
@@ -23,7 +23,7 @@ Partial Public Class Ribbon1
         Dim CellCode As String
         Dim CellInt As Integer
         Dim AdjCount As Integer
-        Dim RowAdd As Integer
+        Dim ColCount As Integer
         Dim m As Object
         Dim k As Object
 
@@ -74,11 +74,11 @@ Partial Public Class Ribbon1
                 ' at row 3, column 2, Excel (2, 3) goes to Word (4, 4).
                 RowM = (app.Selection.Range.Information(word.WdInformation.wdEndOfRangeRowNumber))
                 Col = (app.Selection.Range.Information(word.WdInformation.wdEndOfRangeColumnNumber))
-                [lib] = wdk.Application.Selection.Rows.Count
-                RowAdd = wdk.Application.Selection.Columns.Count
-                For i = 1 To [lib]
-                    For j = 1 To RowAdd
-                        If j <= (RowAdd - AdjCount) Then
+                RowCount = wdk.Application.Selection.Rows.Count
+                ColCount = wdk.Application.Selection.Columns.Count
+                For i = 1 To RowCount
+                    For j = 1 To ColCount
+                        If j <= (ColCount - AdjCount) Then
                             ' A cell equal to the one above it is skipped, so a vertical run of
                             ' repeated values is written only once.
                             If CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value <> CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i - 1, j), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value Then
@@ -147,12 +147,12 @@ Partial Public Class Ribbon1
                 Next
                 RowM = (app.Selection.Range.Information(word.WdInformation.wdEndOfRangeRowNumber))
                 Col = (app.Selection.Range.Information(word.WdInformation.wdEndOfRangeColumnNumber))
-                [lib] = wdk.Application.Selection.Rows.Count
-                RowAdd = wdk.Application.Selection.Columns.Count
-                For i = 1 To [lib]
+                RowCount = wdk.Application.Selection.Rows.Count
+                ColCount = wdk.Application.Selection.Columns.Count
+                For i = 1 To RowCount
 
-                    For j = 1 To RowAdd
-                        If j <= (RowAdd - AdjCount) Then
+                    For j = 1 To ColCount
+                        If j <= (ColCount - AdjCount) Then
                             If CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value <> CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i - 1, j + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value Then
 
                                 CellCode = CStr(CallByName(CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914551), CallType.Get), ResourceStrings.GetResourceString(-1402916962), CallType.Get))
@@ -195,7 +195,7 @@ Partial Public Class Ribbon1
                         ' raising AdjCount, so later reads use column j + AdjCount and the row
                         ' ends early. For a row A, A, B: at j = 1 AdjCount becomes 1, and at j = 2
                         ' column 3 (B) is written into Word column Col + 1.
-                        Do While j + AdjCount < RowAdd AndAlso CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value = CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + 1 + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value
+                        Do While j + AdjCount < ColCount AndAlso CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value = CallByName(CallByName(CallByName(wdk.Application.ActiveSheet, ResourceStrings.GetResourceString(-1402914185), CallType.Get), ResourceStrings.GetResourceString(-1402914203), CallType.Get).Cells(i, j + 1 + AdjCount), ResourceStrings.GetResourceString(-1402914535), CallType.Get).Value
                             AdjCount = AdjCount + 1
                         Loop
                     Next
