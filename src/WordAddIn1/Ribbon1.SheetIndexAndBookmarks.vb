@@ -82,17 +82,17 @@ Partial Public Class Ribbon1
         ' Errors are skipped, so a bookmark that fails the call below does not stop the loop, and
         ' the closing message always shows.
         On Error Resume Next
-        Dim doc As Word.Application '宏所在的Application
+        Dim app As Word.Application '宏所在的Application
         Dim bm As Object
-        doc = Globals.ThisAddIn.Application
+        app = Globals.ThisAddIn.Application
         ' Hidden bookmarks are left out of the collection unless ShowHidden is True. It is set
         ' before the prompt, so it stays set even when the user cancels.
-        doc.ActiveDocument.Bookmarks.ShowHidden = True
+        app.ActiveDocument.Bookmarks.ShowHidden = True
 
         If MsgBox(ResourceStrings.GetResourceString(-1402912788), 1) = MsgBoxResult.Cancel Then Exit Sub
         ' From the last one back, so each deletion leaves the ones still to come in place.
-        For bm = doc.ActiveDocument.Bookmarks.Count To 1 Step -1
-            CallByName(doc.ActiveDocument.Bookmarks(bm), ResourceStrings.GetResourceString(-1402912879), CallType.Method)
+        For bm = app.ActiveDocument.Bookmarks.Count To 1 Step -1
+            CallByName(app.ActiveDocument.Bookmarks(bm), ResourceStrings.GetResourceString(-1402912879), CallType.Method)
 
         Next
         MsgBox(ResourceStrings.GetResourceString(-1402914324))
@@ -106,10 +106,10 @@ Partial Public Class Ribbon1
 
 
         On Error Resume Next
-        Dim doc As Word.Application '宏所在的Application
+        Dim app As Word.Application '宏所在的Application
         Dim bm As Object
         Dim i As Integer, findnumber As Integer
-        doc = Globals.ThisAddIn.Application
+        app = Globals.ThisAddIn.Application
         Dim ExcelApp As Excel.Application
         ExcelApp = GetObject(, ResourceStrings.GetResourceString(-1402915953))
 
@@ -142,7 +142,7 @@ Partial Public Class Ribbon1
         ' Numbers only matching bookmarks, so the numbering has no gaps.
         i = 1
 
-        For Each bm In doc.ActiveDocument.Bookmarks
+        For Each bm In app.ActiveDocument.Bookmarks
             If InStr(1, CallByName(bm, ResourceStrings.GetResourceString(-1402913516), CallType.Get), ResourceStrings.GetResourceString(-1402913525)) > 0 Then
                 findnumber = 0
                 kk = fpan.ResultsView.Items.Add(i)
