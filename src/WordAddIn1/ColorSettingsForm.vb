@@ -13,7 +13,7 @@ Public Class ColorSettingsForm
             ColorValueLabel.Text = My.Settings.d2
         Else
             My.Settings.d1 = "黄色"
-            My.Settings.d2 = CStr(7)
+            My.Settings.d2 = "7"
             ColorNameLabel.Text = My.Settings.d1
             ColorValueLabel.Text = My.Settings.d2
         End If
@@ -34,58 +34,58 @@ Public Class ColorSettingsForm
             ColorNameLabel.Text = "黄色"
             ' Each number shown is the integer value of the matched WdColorIndex member, e.g.
             ' wdYellow is 7; it becomes label text on assignment.
-            ColorValueLabel.Text = CInt(7)
+            ColorValueLabel.Text = 7
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdBrightGreen Then
             ColorNameLabel.Text = "亮绿"
-            ColorValueLabel.Text = CInt(4)
+            ColorValueLabel.Text = 4
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdTurquoise Then
             ColorNameLabel.Text = "绿松石"
-            ColorValueLabel.Text = CInt(3)
+            ColorValueLabel.Text = 3
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdPink Then
             ColorNameLabel.Text = "粉红"
-            ColorValueLabel.Text = CInt(5)
+            ColorValueLabel.Text = 5
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdBlue Then
             ColorNameLabel.Text = "蓝色"
-            ColorValueLabel.Text = CInt(2)
+            ColorValueLabel.Text = 2
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdRed Then
             ColorNameLabel.Text = "红色"
-            ColorValueLabel.Text = CInt(6)
+            ColorValueLabel.Text = 6
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdDarkBlue Then
             ColorNameLabel.Text = "深蓝"
-            ColorValueLabel.Text = CInt(9)
+            ColorValueLabel.Text = 9
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdTeal Then
             ColorNameLabel.Text = "蓝绿"
-            ColorValueLabel.Text = CInt(10)
+            ColorValueLabel.Text = 10
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdGreen Then
             ColorNameLabel.Text = "绿色"
-            ColorValueLabel.Text = CInt(11)
+            ColorValueLabel.Text = 11
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdViolet Then
             ColorNameLabel.Text = "紫红"
-            ColorValueLabel.Text = CInt(12)
+            ColorValueLabel.Text = 12
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdDarkRed Then
             ColorNameLabel.Text = "深红"
-            ColorValueLabel.Text = CInt(13)
+            ColorValueLabel.Text = 13
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdDarkYellow Then
             ColorNameLabel.Text = "深黄"
-            ColorValueLabel.Text = CInt(14)
+            ColorValueLabel.Text = 14
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdGray50 Then
             ColorNameLabel.Text = "灰色50%"
-            ColorValueLabel.Text = CInt(15)
+            ColorValueLabel.Text = 15
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdGray25 Then
             ColorNameLabel.Text = "灰色25%"
-            ColorValueLabel.Text = CInt(16)
+            ColorValueLabel.Text = 16
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdBlack Then
             ColorNameLabel.Text = "黑色"
-            ColorValueLabel.Text = CInt(1)
+            ColorValueLabel.Text = 1
         ElseIf wordApp.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdAuto Then
             ColorNameLabel.Text = "自动"
-            ColorValueLabel.Text = CInt(0)
+            ColorValueLabel.Text = 0
 
         Else
             ' 999 matches none of the numbers above and marks a color this list does not map; Save
             ' would store it as it stands.
             ColorNameLabel.Text = "Word存储的值目前不支持"
-            ColorValueLabel.Text = CInt(999)
+            ColorValueLabel.Text = 999
         End If
     End Sub
 
