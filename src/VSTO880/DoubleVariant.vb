@@ -32,7 +32,7 @@ Friend NotInheritable Class DoubleVariant : Inherits [Variant]
             Case 10
                 SetDouble(CDbl(CType(src, ByteVariant).GetByte()))
             Case 13
-                SetDouble(CDbl(CType(src, IdValue).aln()))
+                SetDouble(CDbl(CType(src, Int16Value).aln()))
             Case 8
                 SetDouble(CDbl(CType(src, Int32Value).ane()))
             Case 7
@@ -40,11 +40,11 @@ Friend NotInheritable Class DoubleVariant : Inherits [Variant]
             Case 4
                 SetDouble(CDbl(CType(src, SByteVariant).GetSByte()))
             Case 20
-                SetDouble(CDbl(CType(src, LocalIndexOperand).kh()))
+                SetDouble(CDbl(CType(src, UInt16Value).kh()))
             Case 2
                 SetDouble(CDbl(CType(src, UIntValue).Value))
             Case 11
-                SetDouble(CDbl(CType(src, Global.Int32Value).xw()))
+                SetDouble(CDbl(CType(src, UInt64Value).xw()))
             Case 5
                 SetDouble(CDbl(CType(src, NullValue).yo()))
             Case Else

@@ -27,17 +27,17 @@ Friend NotInheritable Class EnumVariant : Inherits [Variant]
         Dim node As Integer = other.TypeCode()
         Select Case node
             Case 13
-                SetEnum(CType(System.Enum.ToObject(_value.GetType(), CType(other, IdValue).aln()), System.Enum))
+                SetEnum(CType(System.Enum.ToObject(_value.GetType(), CType(other, Int16Value).aln()), System.Enum))
             Case 8
                 SetEnum(CType(System.Enum.ToObject(_value.GetType(), CType(other, Int32Value).ane()), System.Enum))
             Case 7
                 SetEnum(CType(System.Enum.ToObject(_value.GetType(), CType(other, Int64Value).fv()), System.Enum))
             Case 20
-                SetEnum(CType(System.Enum.ToObject(_value.GetType(), CType(other, LocalIndexOperand).kh()), System.Enum))
+                SetEnum(CType(System.Enum.ToObject(_value.GetType(), CType(other, UInt16Value).kh()), System.Enum))
             Case 2
                 SetEnum(CType(System.Enum.ToObject(_value.GetType(), CType(other, UIntValue).Value), System.Enum))
             Case 11
-                SetEnum(CType(System.Enum.ToObject(_value.GetType(), CType(other, Global.Int32Value).xw()), System.Enum))
+                SetEnum(CType(System.Enum.ToObject(_value.GetType(), CType(other, UInt64Value).xw()), System.Enum))
             Case 4
                 SetEnum(CType(System.Enum.ToObject(_value.GetType(), CType(other, SByteVariant).GetSByte()), System.Enum))
             Case 10

@@ -62,7 +62,7 @@ Friend NotInheritable Class SByteVariant : Inherits [Variant]
         wl(src.wl())
         Select Case src.TypeCode()
             Case 19
-                SetSByte(System.Convert.ToSByte(CType(src, DecimalValue).anb()))
+                SetSByte(System.Convert.ToSByte(CType(src, BooleanValue).anb()))
             Case 4
                 SetSByte(CType(src, SByteVariant).GetSByte())
             Case 22
@@ -70,17 +70,17 @@ Friend NotInheritable Class SByteVariant : Inherits [Variant]
             Case 10
                 SetSByte(CSByte(CType(src, ByteVariant).GetByte()))
             Case 13
-                SetSByte(CSByte(CType(src, IdValue).aln()))
+                SetSByte(CSByte(CType(src, Int16Value).aln()))
             Case 8
                 SetSByte(CSByte(CType(src, Int32Value).ane()))
             Case 20
-                SetSByte(CSByte(CType(src, LocalIndexOperand).kh()))
+                SetSByte(CSByte(CType(src, UInt16Value).kh()))
             Case 2
                 SetSByte(CSByte(CType(src, UIntValue).Value))
             Case 7
                 SetSByte(CSByte(CType(src, Int64Value).fv()))
             Case 11
-                SetSByte(CSByte(CType(src, Global.Int32Value).xw()))
+                SetSByte(CSByte(CType(src, UInt64Value).xw()))
             Case 5
                 SetSByte(System.Convert.ToSByte(CType(src, NullValue).yo()))
             Case 15

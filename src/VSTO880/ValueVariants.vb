@@ -49,7 +49,7 @@ Friend NotInheritable Class ByteVariant : Inherits [Variant]
     End Function
 End Class
 
-Friend NotInheritable Class IdValue : Inherits [Variant]
+Friend NotInheritable Class Int16Value : Inherits [Variant]
     Public Function aln() As Short
         Return CShort(BoxedValue())
     End Function
@@ -76,7 +76,7 @@ Friend NotInheritable Class Int64Value : Inherits [Variant]
     End Function
 End Class
 
-Friend NotInheritable Class LocalIndexOperand : Inherits [Variant]
+Friend NotInheritable Class UInt16Value : Inherits [Variant]
     Public Function kh() As UShort
         Return CUShort(BoxedValue())
     End Function
@@ -105,7 +105,7 @@ Friend NotInheritable Class NullValue : Inherits [Variant]
     End Function
 End Class
 
-Friend NotInheritable Class DecimalValue : Inherits [Variant]
+Friend NotInheritable Class BooleanValue : Inherits [Variant]
     Public Function anb() As Boolean
         Return CBool(BoxedValue())
     End Function
@@ -131,7 +131,7 @@ Friend NotInheritable Class ArrayStorage : Inherits [Variant]
     End Function
 End Class
 
-Friend NotInheritable Class ei : Inherits [Variant]
+Friend NotInheritable Class StringValue : Inherits [Variant]
     Public Overrides Function TypeCode() As Integer
         Return 18
     End Function
@@ -143,7 +143,7 @@ Friend NotInheritable Class UIntPtrValue : Inherits [Variant]
     End Function
 End Class
 
-Friend NotInheritable Class c : Inherits [Variant]
+Friend NotInheritable Class CharValue : Inherits [Variant]
     Public Overrides Function TypeCode() As Integer
         Return 6
     End Function
@@ -157,10 +157,8 @@ Friend NotInheritable Class ObjectValue : Inherits [Variant]
         Return 17
     End Function
 End Class
-End Namespace
 
-' The unsigned 64-bit value, declared outside VSTO880 as its callers name it (Global.Int32Value).
-Friend NotInheritable Class Int32Value : Inherits VSTO880.[Variant]
+Friend NotInheritable Class UInt64Value : Inherits [Variant]
     Public Function xw() As ULong
         Return CULng(BoxedValue())
     End Function
@@ -168,3 +166,4 @@ Friend NotInheritable Class Int32Value : Inherits VSTO880.[Variant]
         Return 11
     End Function
 End Class
+End Namespace

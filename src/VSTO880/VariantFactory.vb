@@ -32,23 +32,23 @@ Friend NotInheritable Class VariantFactory
         ElseIf NotSameNorDerivedType(Of System.Array)(dtype) = False Then
             node = New ArrayStorage()
         ElseIf NotSameNorDerivedType(Of System.String)(dtype) = False Then
-            node = New ei()
+            node = New StringValue()
         ElseIf NotSameNorDerivedType(Of System.IntPtr)(dtype) = False Then
             node = New PointerValue()
         ElseIf NotSameNorDerivedType(Of System.UIntPtr)(dtype) = False Then
             node = New UIntPtrValue()
         ElseIf NotSameNorDerivedType(Of System.UInt64)(dtype) = False Then
-            node = New Global.Int32Value()
+            node = New UInt64Value()
         ElseIf NotSameNorDerivedType(Of System.UInt32)(dtype) = False Then
             node = New UIntValue()
         ElseIf NotSameNorDerivedType(Of System.UInt16)(dtype) = False Then
-            node = New LocalIndexOperand()
+            node = New UInt16Value()
         ElseIf NotSameNorDerivedType(Of System.Int64)(dtype) = False Then
             node = New Int64Value()
         ElseIf NotSameNorDerivedType(Of System.Int32)(dtype) = False Then
             node = New Int32Value()
         ElseIf NotSameNorDerivedType(Of System.Int16)(dtype) = False Then
-            node = New IdValue()
+            node = New Int16Value()
         ElseIf NotSameNorDerivedType(Of System.Byte)(dtype) = False Then
             node = New ByteVariant()
         ElseIf NotSameNorDerivedType(Of System.SByte)(dtype) = False Then
@@ -58,9 +58,9 @@ Friend NotInheritable Class VariantFactory
         ElseIf NotSameNorDerivedType(Of System.Single)(dtype) = False Then
             node = New FloatValue()
         ElseIf NotSameNorDerivedType(Of System.Boolean)(dtype) = False Then
-            node = New DecimalValue()
+            node = New BooleanValue()
         ElseIf NotSameNorDerivedType(Of System.Char)(dtype) = False Then
-            node = New c()
+            node = New CharValue()
         ElseIf TypeCache.IsNullableType(dtype) Then
             Dim typeNode As New NullValue()
             typeNode.wl(dtype)
