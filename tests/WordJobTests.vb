@@ -61,7 +61,7 @@ Public Class WordJobTests
     End Sub
 
     <Fact>
-    Public Sub CycleHighlightColorNamesTheDefaultHighlight()
+    Public Sub ShowHighlightColorNamesTheDefaultHighlight()
         Dim host As New AddInHost(AddInHost.ThreeTables())
         Assert.Equal({"当前的高亮颜色是黄色"}, AddInHost.Click(host.Ribbon.ButtonTwenty))
         host.Word.Options.DefaultHighlightColorIndex = Word.WdColorIndex.wdWhite

@@ -131,7 +131,7 @@ Partial Public Class Ribbon1
         MsgBox(ResourceStrings.GetResourceString(-1402914324))
     End Sub
 
-    Private Sub ProcessSelectedBookmarks(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonSix.Click
+    Private Sub DeleteSelectedBookmarks(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ButtonSix.Click
         If LicenseGuard.IsRegistered() Then
         ElseIf Not LicenseGuard.IsTrialActive() Then
             LicenseGuard.ShowRegistration()

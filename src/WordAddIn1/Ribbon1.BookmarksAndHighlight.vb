@@ -28,7 +28,7 @@ Namespace WordAddIn1
             MsgBox("书签已清除。", vbOKOnly)
         End Sub
 
-        Private Sub SyncBookmarksFromWorkbook(sender As Object, e As RibbonControlEventArgs) Handles ButtonTwentyTwo.Click
+        Private Sub SyncBookmarksToWorkbook(sender As Object, e As RibbonControlEventArgs) Handles ButtonTwentyTwo.Click
             On Error Resume Next
 
             Dim sTime As Object
@@ -112,7 +112,7 @@ Namespace WordAddIn1
             End If
         End Sub
 
-        Private Sub CycleHighlightColor(sender As Object, e As RibbonControlEventArgs) Handles ButtonTwenty.Click
+        Private Sub ShowHighlightColor(sender As Object, e As RibbonControlEventArgs) Handles ButtonTwenty.Click
             On Error Resume Next
             Dim myWord As Word.Application
             myWord = Globals.ThisAddIn.Application
